@@ -1,0 +1,62 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RestaurarCalvaRioToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MarcarFichajeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MarcarIncidenciaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IdiomaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EspañolToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InglesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents CopiaDeSeguridadDeLaBaseDeDatosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents ListadoDeFichajesTotalesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents ConfiguracionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents id As System.Windows.Forms.Label
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents pass_usu_Ad As System.Windows.Forms.TextBox
+    Friend WithEvents Rb2 As System.Windows.Forms.RadioButton
+    Friend WithEvents Rb1 As System.Windows.Forms.RadioButton
+    Friend WithEvents ConfiguracionToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pass_Ad As System.Windows.Forms.TextBox
+    Friend WithEvents pass_usu As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents pwy1 As System.Windows.Forms.TextBox
+    Friend WithEvents pwu2 As System.Windows.Forms.TextBox
+    Friend WithEvents pwa2 As System.Windows.Forms.TextBox
+    Friend WithEvents pwa1 As System.Windows.Forms.TextBox
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents est_Sis As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripSplitButton1 As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents nserie As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Timer3 As System.Windows.Forms.Timer
+    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents FichajesEIncidenciasManualesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents aviso As System.Windows.Forms.Label
+    Friend WithEvents IntroducirLaIDDeLicenciaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NotificarDeUnErrorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+End Class
