@@ -1,0 +1,13 @@
+Public Class empresa
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Form1.update_empresa(nempresa.Text, nif.Text, direccion.Text, telefono.Text)
+        MsgBox("Datos de la empresa guardados")
+        Me.Close()
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Me.Close()
+    End Sub
+
+End Class

@@ -1,0 +1,55 @@
+Imports System.IO
+Imports CalvaRio.My
+
+''' <summary>
+''' El programa como lo arranca un usuario, una vez para todas las pruebas (la configuracion de
+''' usuario es nueva: .ci/test da un XDG_DATA_HOME vacio): una carpeta de trabajo nueva, DCPR
+''' borrada y creada de nuevo por CrearBD en un proceso hijo (que acaba con
+''' End), y Form1 abierto con la configuracion recien puesta, pasando por el registro y el
+''' periodo de prueba.
+''' </summary>
+Public Class Programa
+    Public Shared ReadOnly Servidor As String = "127.0.0.1"
+    Public Shared ReadOnly Clave As String = If(Environment.GetEnvironmentVariable("CALVARIO_DB_PASSWORD"), "calvario")
+    Public Shared ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "calvario-pruebas-" & Process.GetCurrentProcess().Id)
+
+    Public SalidaCrearBD As String
+    Public CodigoCrearBD As Integer
+
+    Public Sub New()
+        Directory.CreateDirectory(Carpeta)
+        Environment.CurrentDirectory = Carpeta
+        Sql("DROP DATABASE IF EXISTS DCPR", "")
+        Dim hijo = Procesos.Lanzar("inicio-nuevo", Servidor, Clave)
+        SalidaCrearBD = hijo.Item1
+        CodigoCrearBD = hijo.Item2
+        If Sql("SHOW DATABASES LIKE 'dcpr'", "").Rows.Count = 0 Then Throw New Exception("CrearBD no creo DCPR:" & vbLf & SalidaCrearBD)
+        Interfaz.Ejecutar(Sub()
+                              ' Lo que el usuario escribio en CrearBD (el hijo lo guardo en su propia configuracion).
+                              MySettings.Default.servidor = Servidor
+                              MySettings.Default.password = Clave
+                              MySettings.Default.Save()
+                          End Sub)
+        Interfaz.Responder("registro", Interfaz.Pulsar("Button3"))
+        Interfaz.Ejecutar(Sub() MyProject.Forms.Form1.Show())
+    End Sub
+
+    ''' <summary>Una consulta directa a MariaDB para comprobar lo que el programa escribio.</summary>
+    Public Shared Function Sql(ByVal consulta As String, Optional ByVal bd As String = "DCPR") As DataTable
+        Using con As New MySqlConnection("server=" & Servidor & ";uid=root;password=" & Clave & If(bd = "", "", ";database=" & bd))
+            con.Open()
+            Dim tabla As New DataTable
+            tabla.Load(New MySqlCommand(consulta, con).ExecuteReader())
+            Return tabla
+        End Using
+    End Function
+
+    Public Shared Function Form1() As CalvaRio.Form1
+        Return Interfaz.Ejecutar(Function() MyProject.Forms.Form1)
+    End Function
+End Class
+
+<CollectionDefinition("Programa")>
+Public Class ColeccionPrograma
+    Implements ICollectionFixture(Of Programa)
+End Class
