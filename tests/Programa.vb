@@ -9,7 +9,7 @@ Imports CalvaRio.My
 ''' periodo de prueba.
 ''' </summary>
 Public Class Programa
-    Public Shared ReadOnly Servidor As String = "127.0.0.1"
+    Public Shared ReadOnly Servidor As String = If(Environment.GetEnvironmentVariable("CALVARIO_DB_SERVIDOR"), "127.0.0.1")
     Public Shared ReadOnly Clave As String = If(Environment.GetEnvironmentVariable("CALVARIO_DB_PASSWORD"), "calvario")
     Public Shared ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "calvario-pruebas-" & Process.GetCurrentProcess().Id)
 
