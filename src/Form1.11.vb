@@ -277,10 +277,11 @@ Partial Public Class Form1
         While CancelCapture = False
             Dim nombfich_des, encontrado, huella As String
 
-            While objDevice.CheckFinger = 0
+            ' Desmarcar CheckBox1 pone CancelCapture y el bucle acaba sin tomar otro dedo.
+            While objDevice.CheckFinger = 0 And CancelCapture = False
                 Application.DoEvents()
             End While
-            If Timer3.Enabled = False Then
+            If Timer3.Enabled = False And CancelCapture = False Then
 
                 textcompro.Text = ""
                 tipo = "Fichaje"
@@ -289,6 +290,8 @@ Partial Public Class Form1
                 encontrado = Me.UserIdentify(huella)
                 Timer3.Enabled = True
             Else
+                ' Mientras Timer3 cuenta, la ventana (y el propio Timer3) sigue atendida.
+                Application.DoEvents()
             End If
 
         End While
@@ -301,8 +304,11 @@ Partial Public Class Form1
         configuracion.CheckBox2.CheckState = Me.CheckBox1.CheckState
         My.Settings.Save()
         If CheckBox1.Checked = True Then
-            Me.iniciar_bar()
+            ' El bucle del lector empieza al acabar el evento en curso (Form1_Load, el Guardar de
+            ' configuracion), asi la ventana se muestra y el dialogo se cierra.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.iniciar_bar))
         Else
+            CancelCapture = True
         End If
 
     End Sub

@@ -5,8 +5,9 @@ Public Class registro
     Private prueba_iniciada As Boolean
 
     Private Sub registro_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Form1_Load puede abrir el registro varias veces al arrancar.
-        If prueba_iniciada Then Me.Close()
+        ' Form1_Load puede abrir el registro varias veces al arrancar; desde el menu (Button3
+        ' desactivado) se queda abierto.
+        If prueba_iniciada And Button3.Enabled Then Me.Close()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click

@@ -1,3 +1,4 @@
+Imports System.IO
 Imports CalvaRio.My
 
 <Collection("Programa")>
@@ -22,5 +23,70 @@ Public Class ArranquePruebas
                                              Return n
                                          End Function)
         Assert.NotNull(usuarios)
+    End Sub
+
+    <Fact>
+    Public Sub CrearBD_construye_DCPR_con_sus_tablas_y_filas_y_pide_reiniciar()
+        Assert.Contains("MENSAJE: Proceso Finalizado, es preciso reiniciar el programa", programa.SalidaCrearBD)
+        Assert.DoesNotContain("FORM1 ABIERTO", programa.SalidaCrearBD)
+        Assert.Equal("1.14", Programa.Sql("SELECT valor FROM configuracion WHERE id = 4").Rows(0)(0))
+        Assert.Equal(9, Programa.Sql("SELECT * FROM tipos_incidencia").Rows.Count)
+        Assert.Equal(1, Programa.Sql("SELECT * FROM horarios WHERE id = 1").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub El_arranque_siguiente_con_la_prueba_en_curso_llega_a_la_ventana_principal()
+        Dim salida = Procesos.Lanzar(Programa.ConfigPrimerArranque, "inicio")
+        Assert.Contains("MENSAJE: Lleva 0 de prueba de los 30 totales.", salida)
+        Assert.Contains("FORM1 ABIERTO: Base Datos version 1.14 - Ok", salida)
+    End Sub
+
+    <Fact>
+    Public Sub Con_la_prueba_acabada_el_registro_no_deja_seguir()
+        Dim salida = Procesos.Lanzar(Path.Combine(Programa.Carpeta, "config-" & Guid.NewGuid().ToString("N")), "prueba-acabada")
+        Assert.Contains("MENSAJE: Fin de periodo de prueba.", salida)
+        Assert.Contains("BOTON3: False", salida)
+        Assert.DoesNotContain("FORM1 ABIERTO", salida)
+    End Sub
+
+    <Fact>
+    Public Sub Solo_memorizar_password_guarda_el_servidor_y_el_siguiente_arranque_entra()
+        Dim config = Path.Combine(Programa.Carpeta, "config-" & Guid.NewGuid().ToString("N"))
+        Dim primera = Procesos.Lanzar(config, "inicio-nuevo", Programa.Servidor, Programa.Clave, "solo")
+        Assert.Contains("MENSAJE: Proceso Finalizado, es preciso reiniciar el programa", primera)
+        Assert.Contains("FORM1 ABIERTO: Base Datos version 1.14 - Ok", Procesos.Lanzar(config, "inicio"))
+    End Sub
+
+    <Fact>
+    Public Sub CrearBD_con_una_password_erronea_da_su_error_y_no_crea_nada()
+        Interfaz.LimpiarMensajes()
+        Interfaz.Responder("CrearBD", Sub(f)
+                                          Dim c = CType(f, CalvaRio.CrearBD)
+                                          c.serv.Text = Programa.Servidor
+                                          c.pass.Text = "no-es-la-clave"
+                                          c.Button1.PerformClick()
+                                          c.Close()
+                                      End Sub)
+        Interfaz.Ejecutar(Sub() Programa.Form1().CrearBaseDeDatosToolStripMenuItem.PerformClick())
+        Assert.Contains(Interfaz.Mensajes, Function(m) m.Contains("Access denied"))
+        Assert.Contains("Error de Conexion.", Interfaz.Mensajes)
+    End Sub
+
+    <Fact>
+    Public Sub Registrar_desde_el_menu_rechaza_un_numero_de_serie_que_no_es_el_de_la_maquina()
+        Interfaz.LimpiarMensajes()
+        Dim boton3 As Boolean = True
+        Interfaz.Responder("registro", Sub(f)
+                                           Dim r = CType(f, CalvaRio.registro)
+                                           boton3 = r.Button3.Enabled
+                                           r.nserie.Text = "DCPR-0-0-0-0"
+                                           r.Button1.PerformClick()
+                                           r.Close()
+                                       End Sub)
+        Interfaz.Ejecutar(Sub() Programa.Form1().RegistrarCalvaRioToolStripMenuItem.PerformClick())
+        Assert.False(boton3)
+        Assert.Contains("Numero de serie erroneo", Interfaz.Mensajes)
+        Assert.NotEqual("1", Interfaz.Ejecutar(Function() MySettings.Default.registrado))
+        Assert.True(Interfaz.Ejecutar(Function() Programa.Form1().Visible))
     End Sub
 End Class

@@ -22,25 +22,33 @@ Public Module Interfaz
     Private Sub Iniciar()
         If hilo IsNot Nothing Then Exit Sub
         Dim listo As New ManualResetEvent(False)
+        Dim fallo As Exception = Nothing
         hilo = New Thread(Sub()
-                              marshal = New Control()
-                              marshal.CreateControl()
-                              Dim h = marshal.Handle
-                              Dim t As New Windows.Forms.Timer With {.Interval = 150}
-                              AddHandler t.Tick, AddressOf Contestar
-                              t.Start()
+                              Try
+                                  marshal = New Control()
+                                  marshal.CreateControl()
+                                  Dim h = marshal.Handle
+                                  Dim t As New Windows.Forms.Timer With {.Interval = 150}
+                                  AddHandler t.Tick, AddressOf Contestar
+                                  t.Start()
+                              Catch ex As Exception
+                                  fallo = ex
+                              End Try
                               listo.Set()
-                              Application.Run()
+                              If fallo Is Nothing Then Application.Run()
                           End Sub)
         hilo.SetApartmentState(ApartmentState.STA)
         hilo.IsBackground = True
         hilo.Start()
         listo.WaitOne()
+        If fallo IsNot Nothing Then Throw New Exception("No arranca el hilo de interfaz", fallo)
     End Sub
 
     ''' <summary>Corre la accion en el hilo de interfaz y espera a que acabe (como mucho 3 minutos).</summary>
     Public Sub Ejecutar(ByVal accion As Action)
         Iniciar()
+        ' Ya en el hilo de interfaz (una accion que llama a otra): se corre sin esperar a si mismo.
+        If Not marshal.InvokeRequired Then accion() : Exit Sub
         Dim fallo As Exception = Nothing
         Dim r = marshal.BeginInvoke(New MethodInvoker(Sub()
                                                           Try

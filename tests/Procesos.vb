@@ -2,42 +2,51 @@ Imports System.IO
 Imports CalvaRio.My
 
 ''' <summary>
-''' Pasos que acaban con End (CrearBD, cerrar el registro) corren en un proceso hijo: este mismo
-''' ensamblado lanzado con mono y el nombre del paso.
+''' Arranques completos del programa en un proceso hijo (este mismo ensamblado lanzado con mono y
+''' el nombre del paso), porque CrearBD y el registro acaban con End. Cada hijo tiene la
+''' configuracion de usuario de la carpeta dada (XDG_DATA_HOME); dos hijos con la misma carpeta son
+''' dos arranques seguidos del mismo usuario.
 ''' </summary>
 Public Module Procesos
 
-    Public Function Lanzar(ByVal ParamArray args() As String) As Tuple(Of String, Integer)
+    Public Function Lanzar(ByVal config As String, ByVal ParamArray args() As String) As String
         Dim inicio As New ProcessStartInfo("mono", """" & New Uri(GetType(Procesos).Assembly.CodeBase).LocalPath & """ " & String.Join(" ", args)) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .WorkingDirectory = Environment.CurrentDirectory}
-        ' Configuracion de usuario nueva para el hijo.
-        inicio.EnvironmentVariables("XDG_DATA_HOME") = IO.Path.Combine(Environment.CurrentDirectory, "config-" & Guid.NewGuid().ToString("N"))
+        inicio.EnvironmentVariables("XDG_DATA_HOME") = config
         Using p = Process.Start(inicio)
             Dim errores = p.StandardError.ReadToEndAsync()
             Dim salida = p.StandardOutput.ReadToEnd()
             If Not p.WaitForExit(180000) Then p.Kill()
-            Return Tuple.Create(salida & errores.Result, p.ExitCode)
+            Return salida & errores.Result
         End Using
     End Function
 
-    Public Function Main(ByVal args() As String) As Integer
+    Public Sub Main(ByVal args() As String)
         Interfaz.Eco = True
         Select Case args(0)
             Case "inicio-nuevo"
                 ' Primer arranque: registro (se inicia la prueba), DCPR no existe y se abre CrearBD.
                 Interfaz.Responder("registro", Interfaz.Pulsar("Button3"))
                 Interfaz.Responder("CrearBD", Sub(f)
-                                       Dim c = CType(f, CalvaRio.CrearBD)
-                                       c.serv.Text = args(1)
-                                       c.pass.Text = args(2)
-                                       If args.Length > 3 Then c.CheckBox1.Checked = True
-                                       c.Button1.PerformClick()
-                                   End Sub)
-            Case "registro-cerrado"
-                Interfaz.Responder("registro", Sub(f) f.Close())
+                                                  Dim c = CType(f, CalvaRio.CrearBD)
+                                                  c.serv.Text = args(1)
+                                                  c.pass.Text = args(2)
+                                                  c.CheckBox1.Checked = args.Length > 3
+                                                  c.Button1.PerformClick()
+                                              End Sub)
+            Case "prueba-acabada"
+                Interfaz.Ejecutar(Sub()
+                                      MySettings.Default.prueba = "1"
+                                      MySettings.Default.f_prueba = Now.AddDays(-31)
+                                  End Sub)
+                Interfaz.Responder("registro", Sub(f)
+                                                   Console.WriteLine("BOTON3: " & CType(f, CalvaRio.registro).Button3.Enabled)
+                                                   f.Close()
+                                               End Sub)
         End Select
         Interfaz.Ejecutar(Sub() MyProject.Forms.Form1.Show())
-        Console.WriteLine("FORM1 ABIERTO")
-        Return 1
-    End Function
+        Console.WriteLine("FORM1 ABIERTO: " & Interfaz.Ejecutar(Function() MyProject.Forms.Form1.checkbd.Text))
+        Console.Out.Flush()
+        Environment.Exit(0)
+    End Sub
 End Module

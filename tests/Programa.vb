@@ -14,16 +14,17 @@ Public Class Programa
     Public Shared ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "calvario-pruebas-" & Process.GetCurrentProcess().Id)
 
     Public SalidaCrearBD As String
-    Public CodigoCrearBD As Integer
+    ''' <summary>La configuracion de usuario del primer arranque (la del proceso hijo).</summary>
+    Public Shared ReadOnly ConfigPrimerArranque As String = Path.Combine(Carpeta, "config-primer-arranque")
 
     Public Sub New()
         Directory.CreateDirectory(Carpeta)
         Environment.CurrentDirectory = Carpeta
         Sql("DROP DATABASE IF EXISTS DCPR", "")
-        Dim hijo = Procesos.Lanzar("inicio-nuevo", Servidor, Clave)
-        SalidaCrearBD = hijo.Item1
-        CodigoCrearBD = hijo.Item2
+        SalidaCrearBD = Procesos.Lanzar(ConfigPrimerArranque, "inicio-nuevo", Servidor, Clave)
         If Sql("SHOW DATABASES LIKE 'dcpr'", "").Rows.Count = 0 Then Throw New Exception("CrearBD no creo DCPR:" & vbLf & SalidaCrearBD)
+        ' Las tablas de avisos de error del sustituto (stubs/licencias), como hace .ci/mariadb.
+        Sql(File.ReadAllText(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Programa).Assembly.CodeBase).LocalPath), "tablas.sql")), "")
         Interfaz.Ejecutar(Sub()
                               ' Lo que el usuario escribio en CrearBD (el hijo lo guardo en su propia configuracion).
                               MySettings.Default.servidor = Servidor
