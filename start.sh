@@ -7,4 +7,5 @@ bash .ci/mariadb
 dotnet build src/CalvaRio.vbproj -v:q -nologo >/dev/null
 cd src/bin/Debug
 export LANG=es_ES.UTF-8
+export MONO_HELP_VIEWER=${MONO_HELP_VIEWER:-xchm}
 exec mono CalvaRio.exe "$@"

@@ -461,7 +461,7 @@ Partial Public Class Form1
         End With
 
         With departamentos
-            .Text = "Department0s"
+            .Text = "Departamentos"
             .Label1.Text = "Codigo de Departamento"
             .Label2.Text = "Descripcion de Departamento"
             .Button1.Text = "Añadir"

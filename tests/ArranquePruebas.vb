@@ -89,4 +89,22 @@ Public Class ArranquePruebas
         Assert.NotEqual("1", Interfaz.Ejecutar(Function() MySettings.Default.registrado))
         Assert.True(Interfaz.Ejecutar(Function() Programa.Form1().Visible))
     End Sub
+    <Fact>
+    Public Sub Un_correo_que_no_se_pudo_enviar_se_guarda_y_se_envia_en_el_arranque_siguiente()
+        Dim config = Path.Combine(Programa.Carpeta, "config-" & Guid.NewGuid().ToString("N"))
+        Dim cuerpo = "Empresa: Pruebas " & Guid.NewGuid().ToString("N")
+        ' Sin receptor de correo en 127.0.0.1:2525 (app.config) el envio falla y queda pendiente.
+        Assert.Contains("CORREO ENVIADO: False PENDIENTE: " & cuerpo, Procesos.Lanzar(config, "correo-pendiente", Programa.Servidor, Programa.Clave, """" & cuerpo & """"))
+        Dim receptor As New ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Debugging") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}
+        Using smtp = Process.Start(receptor)
+            Dim recibido = smtp.StandardOutput.ReadToEndAsync()
+            Threading.Thread.Sleep(1500)
+            Dim salida = Procesos.Lanzar(config, "inicio")
+            smtp.Kill()
+            Assert.Contains("CORREO ENVIADO: True PENDIENTE: " & vbLf, salida)
+            Assert.Contains(cuerpo, recibido.Result)
+            Assert.Contains("Subject: reenvio con conexion", recibido.Result)
+        End Using
+    End Sub
 End Class

@@ -43,8 +43,19 @@ Public Module Procesos
                                                    Console.WriteLine("BOTON3: " & CType(f, CalvaRio.registro).Button3.Enabled)
                                                    f.Close()
                                                End Sub)
+            Case "correo-pendiente"
+                ' Prueba en curso, con un correo que no se pudo enviar.
+                Interfaz.Ejecutar(Sub()
+                                      MySettings.Default.prueba = "1"
+                                      MySettings.Default.f_prueba = Now
+                                      MySettings.Default.servidor = args(1)
+                                      MySettings.Default.password = args(2)
+                                      MySettings.Default.enviado_email = False
+                                      MySettings.Default.email_pendiente = args(3)
+                                  End Sub)
         End Select
         Interfaz.Ejecutar(Sub() MyProject.Forms.Form1.Show())
+        Console.WriteLine("CORREO ENVIADO: " & Interfaz.Ejecutar(Function() MySettings.Default.enviado_email) & " PENDIENTE: " & Interfaz.Ejecutar(Function() MySettings.Default.email_pendiente))
         Console.WriteLine("FORM1 ABIERTO: " & Interfaz.Ejecutar(Function() MyProject.Forms.Form1.checkbd.Text))
         Console.Out.Flush()
         Environment.Exit(0)

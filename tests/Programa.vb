@@ -20,11 +20,11 @@ Public Class Programa
     Public Sub New()
         Directory.CreateDirectory(Carpeta)
         Environment.CurrentDirectory = Carpeta
-        Sql("DROP DATABASE IF EXISTS DCPR", "")
+        Sql("DROP DATABASE IF EXISTS DCPR")
         SalidaCrearBD = Procesos.Lanzar(ConfigPrimerArranque, "inicio-nuevo", Servidor, Clave)
-        If Sql("SHOW DATABASES LIKE 'dcpr'", "").Rows.Count = 0 Then Throw New Exception("CrearBD no creo DCPR:" & vbLf & SalidaCrearBD)
+        If Sql("SHOW DATABASES LIKE 'dcpr'").Rows.Count = 0 Then Throw New Exception("CrearBD no creo DCPR:" & vbLf & SalidaCrearBD)
         ' Las tablas de avisos de error del sustituto (stubs/licencias), como hace .ci/mariadb.
-        Sql(File.ReadAllText(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Programa).Assembly.CodeBase).LocalPath), "tablas.sql")), "")
+        Sql(File.ReadAllText(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Programa).Assembly.CodeBase).LocalPath), "tablas.sql")))
         Interfaz.Ejecutar(Sub()
                               ' Lo que el usuario escribio en CrearBD (el hijo lo guardo en su propia configuracion).
                               MySettings.Default.servidor = Servidor
@@ -35,12 +35,17 @@ Public Class Programa
         Interfaz.Ejecutar(Sub() MyProject.Forms.Form1.Show())
     End Sub
 
-    ''' <summary>Una consulta directa a MariaDB para comprobar lo que el programa escribio.</summary>
-    Public Shared Function Sql(ByVal consulta As String, Optional ByVal bd As String = "DCPR") As DataTable
-        Using con As New MySqlConnection("server=" & Servidor & ";uid=root;password=" & Clave & If(bd = "", "", ";database=" & bd))
+    ''' <summary>Una consulta directa a MariaDB (en DCPR si existe) para comprobar lo que el programa escribio; los valores van en @0, @1...</summary>
+    Public Shared Function Sql(ByVal consulta As String, ByVal ParamArray valores() As Object) As DataTable
+        Using con As New MySqlConnection("server=" & Servidor & ";uid=root;password=" & Clave)
             con.Open()
+            If New MySqlCommand("SHOW DATABASES LIKE 'dcpr'", con).ExecuteScalar() IsNot Nothing Then con.ChangeDatabase("DCPR")
+            Dim orden As New MySqlCommand(consulta, con)
+            For i = 0 To valores.Length - 1
+                orden.Parameters.AddWithValue("@" & i, valores(i))
+            Next
             Dim tabla As New DataTable
-            tabla.Load(New MySqlCommand(consulta, con).ExecuteReader())
+            tabla.Load(orden.ExecuteReader())
             Return tabla
         End Using
     End Function
