@@ -102,8 +102,9 @@ Public Class fich_man
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        ' The form is hidden, not closed, so its controls and their values persist.
-        Me.Hide()
+        ' Close ends ShowDialog (Mono does not end it on Hide); a dialog is not disposed, so its
+        ' controls keep their values.
+        Me.Close()
     End Sub
 
     '---------------------------------------------------------

@@ -56,6 +56,8 @@ Public Module Interfaz
                                                           Catch ex As Exception
                                                               fallo = ex
                                                           End Try
+                                                          ' Una ventana ya cerrada (las de My.Forms se reusan) vuelve a contestarse si se abre otra vez.
+                                                          atendidas.RemoveWhere(Function(f) Not f.Visible)
                                                       End Sub))
         If Not r.AsyncWaitHandle.WaitOne(180000) Then Throw New TimeoutException("La accion no acabo")
         marshal.EndInvoke(r)
