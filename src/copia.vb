@@ -24,7 +24,7 @@ Public Class copia
         Try
             Dim proceso As New Process()
             proceso.StartInfo.FileName = "mysqldump"
-            proceso.StartInfo.Arguments = "--host=" & My.Settings.servidor & " --user=root --password=" & My.Settings.password & " --databases DCPR --result-file=""" & fichero & """"
+            proceso.StartInfo.Arguments = "--host=" & Replace(My.Settings.servidor, ";port=", " --port=") & " --user=root --password=" & My.Settings.password & " --databases DCPR --result-file=""" & fichero & """"
             proceso.StartInfo.UseShellExecute = False
             proceso.StartInfo.RedirectStandardError = True
             proceso.StartInfo.CreateNoWindow = True
