@@ -44,7 +44,9 @@ Public Class ListadosPruebas
     ''' <summary>Un usuario nuevo con horario 1 y Fuera; da su id (y su nombre unico en nombre).</summary>
     Private Shared Function Alta(ByRef nombre As String) As String
         nombre &= Guid.NewGuid().ToString("N").Substring(0, 6)
-        Programa.Sql("INSERT INTO usuarios (nombre, apellidos, horario, activo, DF) VALUES (@0, 'Prueba', '1', '1', 'f')", nombre)
+        ' Las mismas columnas que llena Guardaralta.
+        Programa.Sql("INSERT INTO usuarios (nombre, apellidos, telefono, fechaalta, EMAIL, ANACIMIENTO, CARGO, INFOEXTRA, DEPARTAMENTO, seccion, HORARIO, DF, ACTIVO) " &
+                     "VALUES (@0, 'Prueba', '', CURDATE(), '', '', '', '', '0', '0', '1', 'f', '1')", nombre)
         Return CStr(Programa.Sql("SELECT id FROM usuarios WHERE nombre = @0", nombre).Rows(0)(0))
     End Function
 
