@@ -89,6 +89,7 @@ Partial Class Listadoinci
         '
         'MC1
         '
+        Me.MC1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!)
         Me.MC1.Location = New System.Drawing.Point(230, 55)
         Me.MC1.Name = "MC1"
         Me.MC1.TabIndex = 6
@@ -96,6 +97,7 @@ Partial Class Listadoinci
         '
         'MC2
         '
+        Me.MC2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!)
         Me.MC2.Location = New System.Drawing.Point(470, 55)
         Me.MC2.Name = "MC2"
         Me.MC2.TabIndex = 7

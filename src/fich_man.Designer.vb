@@ -70,6 +70,7 @@ Partial Class fich_man
         '
         'MC2
         '
+        Me.MC2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!)
         Me.MC2.Location = New System.Drawing.Point(276, 210)
         Me.MC2.Name = "MC2"
         Me.MC2.TabIndex = 100
@@ -109,6 +110,7 @@ Partial Class fich_man
         '
         'MC1
         '
+        Me.MC1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!)
         Me.MC1.Location = New System.Drawing.Point(52, 210)
         Me.MC1.Name = "MC1"
         Me.MC1.TabIndex = 95
@@ -320,6 +322,7 @@ Partial Class fich_man
         '
         'mc3
         '
+        Me.mc3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!)
         Me.mc3.Location = New System.Drawing.Point(612, 223)
         Me.mc3.Name = "mc3"
         Me.mc3.TabIndex = 103
