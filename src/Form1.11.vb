@@ -315,7 +315,7 @@ Partial Public Class Form1
 
     Private Sub ConfiguracionToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConfiguracionToolStripMenuItem1.Click
         configuracion.ruta_bd_h.Text = My.Settings.ruta_bd_h
-        configuracion.ShowDialog()
+        If configuracion.ShowDialog() = DialogResult.OK Then CheckBox1.CheckState = configuracion.CheckBox2.CheckState
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click

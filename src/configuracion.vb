@@ -12,9 +12,9 @@ Public Class configuracion
         End If
         My.Settings.ruta_bd_h = ruta_bd_h.Text
         My.Settings.Save()
-        Me.Close()
-        ' El CheckedChanged de Form1.CheckBox1 guarda Hamster2 y arranca el lector continuo.
-        Form1.CheckBox1.CheckState = CheckBox2.CheckState
+        ' Form1 pasa CheckBox2 a su CheckBox1 al cerrarse este dialogo (el lector continuo no
+        ' debe quedar dentro del bucle modal).
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
