@@ -4,6 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 bash .ci/mariadb
+bash .ci/impresora
 dotnet build src/CalvaRio.vbproj -v:q -nologo >/dev/null
 cd src/bin/Debug
 export LANG=es_ES.UTF-8

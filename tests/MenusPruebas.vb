@@ -101,4 +101,13 @@ Public Class MenusPruebas
         Assert.Contains("Codigo de Acceso a Consola Erroneo", Interfaz.Mensajes)
         Assert.False(Interfaz.Ejecutar(Function() MyProject.Forms.consola.Visible))
     End Sub
+
+    <Fact>
+    Public Sub Impresora_de_partes_guarda_la_impresora_elegida_y_la_muestra()
+        ' La impresora PDF de cups-pdf (.ci/impresora), la unica de esta maquina.
+        Interfaz.Responder("DialogForm", Sub(f) f.AcceptButton.PerformClick())
+        Interfaz.Ejecutar(Sub() F1().ImpresoraDePartesToolStripMenuItem.PerformClick())
+        Assert.Equal("PDF", Interfaz.Ejecutar(Function() MySettings.Default.impresora_facturas))
+        Assert.Equal("PDF", Interfaz.Ejecutar(Function() F1().impre.Text))
+    End Sub
 End Class
