@@ -53,7 +53,7 @@ Public Class registro
                 correo.To.Add("registro@localhost")
                 correo.Subject = asunto
                 correo.Body = cuerpo
-                ' Servidor, puerto y remitente salen de system.net/mailSettings en app.config.
+                ' Servidor y puerto salen de system.net/mailSettings en app.config.
                 Using smtp As New SmtpClient()
                     smtp.Send(correo)
                 End Using
