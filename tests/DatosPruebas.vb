@@ -8,10 +8,6 @@ Public Class DatosPruebas
     Public Sub New(ByVal p As Programa)
     End Sub
 
-    Private Shared Function F1() As CalvaRio.Form1
-        Return MyProject.Forms.Form1
-    End Function
-
     Private Shared Function Nuevo() As String
         Return Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
@@ -20,16 +16,12 @@ Public Class DatosPruebas
     Private Shared Sub Pulsar(ByVal g As DataGridView, ByVal columna As String, ByVal valor As String)
         For Each fila As DataGridViewRow In g.Rows
             If CStr(fila.Cells(columna).Value.ToString) = valor Then
-                GetType(DataGridView).GetMethod("OnCellClick", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance).Invoke(g, New Object() {New DataGridViewCellEventArgs(0, fila.Index)})
+                Interfaz.ClicFila(g, fila.Index)
                 Exit Sub
             End If
         Next
         Throw New Exception(valor & " no esta en la rejilla")
     End Sub
-
-    Private Shared Function Valores(ByVal g As DataGridView, ByVal columna As String) As List(Of String)
-        Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(columna).Value.ToString).ToList()
-    End Function
 
     <Fact>
     Public Sub Lista_de_usuarios_muestra_todos_y_guarda_el_usuario_modificado()
@@ -42,7 +34,7 @@ Public Class DatosPruebas
         Interfaz.Responder("listusu", _
             Sub(f)
                 Dim l = CType(f, CalvaRio.listusu)
-                Assert.Subset(New HashSet(Of String)(Valores(l.DataGrid1, "nombre")), New HashSet(Of String)(n))
+                Assert.Subset(New HashSet(Of String)(Interfaz.Columna(l.DataGrid1, "nombre")), New HashSet(Of String)(n))
                 Pulsar(l.DataGrid1, "id", id)
                 visto = l.cod.Text & " " & l.nombre.Text & " " & l.CARGO.Text & " " & l.nombre.ReadOnly
                 l.modi.PerformClick()
@@ -50,10 +42,10 @@ Public Class DatosPruebas
                 l.telefono.Text = "699"
                 l.Activo.Checked = False
                 l.guar.PerformClick()
-                tras = Valores(l.DataGrid1, "nombre")
+                tras = Interfaz.Columna(l.DataGrid1, "nombre")
                 l.Button1.PerformClick()
             End Sub)
-        Interfaz.Ejecutar(Sub() F1().ListadoDeUsuariosToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().ListadoDeUsuariosToolStripMenuItem.PerformClick())
         Assert.Equal(id & " " & n(1) & " Jefe True", visto)
         Dim fila = Programa.Sql("SELECT nombre, telefono, activo FROM usuarios WHERE id = @0", id).Rows(0)
         Assert.Equal({"Nuevo" & n(1), "699", "0"}, {fila(0), fila(1), fila(2)})
@@ -79,7 +71,7 @@ Public Class DatosPruebas
                 p.guardep.PerformClick()
                 f.Close()
             End Sub)
-        Interfaz.Ejecutar(Sub() F1().DepartametosToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().DepartametosToolStripMenuItem.PerformClick())
         Dim ids = d.Select(Function(x) CStr(Programa.Sql("SELECT id FROM departamentos WHERE descripcion IN (@0, @1)", x, "Mod" & x).Rows(0)(0))).ToList()
         Assert.Equal(ids, codigos)
         Assert.Equal(d(0) & " True", cargado)
@@ -101,14 +93,14 @@ Public Class DatosPruebas
                     p.descseccion.Text = nombre
                     p.Button1.PerformClick()
                 Next
-                rejilla = Valores(p.DataGrid3, "seccion")
+                rejilla = Interfaz.Columna(p.DataGrid3, "seccion")
                 Pulsar(p.DataGrid3, "seccion", s(1))
                 cargado = p.depsecn.Text & " " & p.guarsec.Enabled
                 p.descseccionn.Text = "Mod" & s(1)
                 p.guarsec.PerformClick()
                 f.Close()
             End Sub)
-        Interfaz.Ejecutar(Sub() F1().SeccionesToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().SeccionesToolStripMenuItem.PerformClick())
         Assert.Equal(s.ToList(), rejilla)
         Assert.Equal(dep & " True", cargado)
         Assert.Equal({s(0), "Mod" & s(1)}, Programa.Sql("SELECT seccion FROM secciones WHERE ndepartamento = @0 ORDER BY id", CStr(n)).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray())
@@ -120,7 +112,7 @@ Public Class DatosPruebas
                 enAlta = a.seccionalta.Items.Cast(Of Object).Select(Function(x) x.ToString).ToList()
                 a.Button3.PerformClick()
             End Sub)
-        Interfaz.Ejecutar(Sub() F1().AltaDeUsuarioToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().AltaDeUsuarioToolStripMenuItem.PerformClick())
         Assert.Equal({"Escoja Seccion", s(0), "Mod" & s(1)}, enAlta)
     End Sub
 
@@ -145,9 +137,7 @@ Public Class DatosPruebas
                     Interfaz.Pulsar("Button1")(f)
                 End Sub)
             Dim esperado = CInt(Programa.Sql("SELECT MAX(id) FROM horarios").Rows(0)(0)) + 1
-            ' El mismo formulario se abre otra vez: Interfaz solo lo atiende de nuevo tras verlo cerrado.
-            Threading.Thread.Sleep(400)
-            Interfaz.Ejecutar(Sub() F1().NuevoHorarioToolStripMenuItem.PerformClick())
+            Interfaz.Ejecutar(Sub() Programa.Form1().NuevoHorarioToolStripMenuItem.PerformClick())
             Assert.Equal(CStr(esperado), numeros.Last())
             Dim h = Programa.Sql("SELECT lhe1, mhs1, dhs2, vl, sl FROM horarios WHERE id = @0", esperado).Rows(0)
             Assert.Equal({entrada, "11:00", "18:00", "1", "0"}, h.ItemArray.Select(Function(x) x.ToString).ToArray())
@@ -178,7 +168,7 @@ Public Class DatosPruebas
                 l.Button2.PerformClick()
                 l.Button3.PerformClick()
             End Sub)
-        Interfaz.Ejecutar(Sub() F1().ListadoDeHorariosToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().ListadoDeHorariosToolStripMenuItem.PerformClick())
         Assert.Equal({ids(0) & " 06:10 True False True", ids(1) & " 06:20 True False True"}, vistos)
         Assert.True(volvio)
         Dim h = Programa.Sql("SELECT dhe1, dhs1, dl, lhe1, ll FROM horarios WHERE id = @0", ids(1)).Rows(0)
@@ -199,7 +189,7 @@ Public Class DatosPruebas
                 Next
                 Interfaz.Pulsar("Button1")(f)
             End Sub)
-        Interfaz.Ejecutar(Sub() F1().TiposDeIncidenciaToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().TiposDeIncidenciaToolStripMenuItem.PerformClick())
         Assert.Equal(Enumerable.Range(1, 9).Select(Function(i) viejo & i), vistos)
         Assert.Equal(nuevos, Programa.Sql("SELECT descripcion FROM tipos_incidencia WHERE id <= 9 ORDER BY id").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
         Dim lista As List(Of String) = Nothing
@@ -208,7 +198,7 @@ Public Class DatosPruebas
                 lista = CType(f, CalvaRio.listinci).linci.Items.Cast(Of Object).Select(Function(x) x.ToString).ToList()
                 Interfaz.Pulsar("Button2")(f)
             End Sub)
-        Interfaz.Ejecutar(Sub() F1().MarcarIncidenciaToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().MarcarIncidenciaToolStripMenuItem.PerformClick())
         Assert.Equal("3 - " & nuevos(2), lista(3))
         Assert.Equal("9 - " & nuevos(8), lista(9))
     End Sub
@@ -222,12 +212,12 @@ Public Class DatosPruebas
                 e.nempresa.Text = d(0) : e.nif.Text = d(1) : e.direccion.Text = d(2) : e.telefono.Text = d(3)
                 e.Button1.PerformClick()
             End Sub)
-        Interfaz.Ejecutar(Sub() F1().EmpresaToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().EmpresaToolStripMenuItem.PerformClick())
         Assert.Equal(d, Programa.Sql("SELECT empresa, nif, direccion, telefono FROM empresa WHERE id = 1").Rows(0).ItemArray.Select(Function(x) CStr(x)).ToArray())
         ' Un arranque nuevo: un formulario empresa sin datos que Form1_Load llena con showempresa.
         Interfaz.Ejecutar(Sub()
                               MyProject.Forms.empresa.Dispose()
-                              F1().showempresa()
+                              Programa.Form1().showempresa()
                           End Sub)
         Dim vistos As String() = Nothing
         Interfaz.Responder("empresa", _
@@ -236,7 +226,7 @@ Public Class DatosPruebas
                 vistos = {e.nempresa.Text, e.nif.Text, e.direccion.Text, e.telefono.Text}
                 e.Button2.PerformClick()
             End Sub)
-        Interfaz.Ejecutar(Sub() F1().EmpresaToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().EmpresaToolStripMenuItem.PerformClick())
         Assert.Equal(d, vistos)
     End Sub
 
@@ -247,7 +237,7 @@ Public Class DatosPruebas
                 Interfaz.Pulsar("Button1")(f)
                 Interfaz.Pulsar("Button2")(f)
             End Sub)
-        Interfaz.Ejecutar(Sub() F1().CopiaDeSeguridadDeLaBaseDeDatosToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().CopiaDeSeguridadDeLaBaseDeDatosToolStripMenuItem.PerformClick())
         Return String.Join(vbLf, Interfaz.Mensajes)
     End Function
 

@@ -10,15 +10,9 @@ Public Class HuellaPruebas
     Public Sub New(ByVal p As Programa)
     End Sub
 
-    Private Shared Function F1() As CalvaRio.Form1
-        Return MyProject.Forms.Form1
-    End Function
-
     ''' <summary>Da de alta un usuario por su ventana con el dedo dado; devuelve codalta y lo que mostraba.</summary>
     Private Shared Function Alta(ByVal nombre As String, ByVal dedoTexto As String) As String()
         Dim vistos As String() = Nothing
-        ' Interfaz olvida una ventana cerrada en su siguiente tic: sin esperar, la misma ventana reabierta no se contesta.
-        Threading.Thread.Sleep(400)
         Interfaz.Responder("altausuario", Sub(f)
                                               Dim a = CType(f, CalvaRio.altausuario)
                                               Dim antes = a.Button2.Enabled
@@ -29,7 +23,7 @@ Public Class HuellaPruebas
                                               vistos = {a.codalta.Text, a.Text1.Text.Trim(), antes.ToString(), a.Button2.Enabled.ToString()}
                                               a.Button2.PerformClick()
                                           End Sub)
-        Interfaz.Ejecutar(Sub() F1().AltaDeUsuarioToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().AltaDeUsuarioToolStripMenuItem.PerformClick())
         Return vistos
     End Function
 
@@ -52,9 +46,9 @@ Public Class HuellaPruebas
         Assert.Contains(bd, Function(l) l.StartsWith(a2(0) & vbTab))
         ' El dedo de cada uno lo identifica a el.
         File.WriteAllText(Dedo, "dedo " & n2)
-        Interfaz.Ejecutar(Sub() F1().ComprobacionDeHuellasToolStripMenuItem.PerformClick())
-        Assert.Equal({a2(0), n2}, Interfaz.Ejecutar(Function() {F1().textcompro.Text, F1().textcompro2.Text}))
-        Interfaz.Ejecutar(Sub() F1().ok.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().ComprobacionDeHuellasToolStripMenuItem.PerformClick())
+        Assert.Equal({a2(0), n2}, Interfaz.Ejecutar(Function() {Programa.Form1().textcompro.Text, Programa.Form1().textcompro2.Text}))
+        Interfaz.Ejecutar(Sub() Programa.Form1().ok.PerformClick())
     End Sub
 
     <Fact>
@@ -63,7 +57,6 @@ Public Class HuellaPruebas
         Dim nombre = "Sin" & Guid.NewGuid().ToString("N").Substring(0, 8), seccion = "Sec" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Programa.Sql("INSERT INTO departamentos (descripcion) VALUES (@0)", nombre)
         Dim guardar As Boolean = True, secciones As Object() = Nothing
-        Threading.Thread.Sleep(400)
         Interfaz.Responder("altausuario", Sub(f)
                                               Dim a = CType(f, CalvaRio.altausuario)
                                               Dim i = a.departamentoALTA.Items.IndexOf(nombre)
@@ -76,7 +69,7 @@ Public Class HuellaPruebas
                                               guardar = a.Button2.Enabled
                                               a.Button3.PerformClick()
                                           End Sub)
-        Interfaz.Ejecutar(Sub() F1().AltaDeUsuarioToolStripMenuItem.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().AltaDeUsuarioToolStripMenuItem.PerformClick())
         Assert.Equal({"Escoja Seccion", seccion}, secciones)
         Assert.False(guardar)
         Assert.Contains("No se detecto ninguna huella, vuelva a intentarlo", Interfaz.Mensajes)
@@ -93,12 +86,12 @@ Public Class HuellaPruebas
         Dim h = Programa.Sql("INSERT INTO horarios (" & columnas & ") VALUES (" & String.Join(",", Enumerable.Repeat("@0,@1,@1,@1,'1'", 7)) & "); SELECT LAST_INSERT_ID()", "00:00", "23:59").Rows(0)(0)
         Programa.Sql("UPDATE usuarios SET horario = @0 WHERE id = @1", h, cod)
         File.WriteAllText(Dedo, "dedo " & nombre)
-        Interfaz.Ejecutar(Sub() F1().FicharToolStripMenuItem.PerformClick())
-        Assert.Equal({cod, nombre}, Interfaz.Ejecutar(Function() {F1().textcompro.Text, F1().textcompro2.Text}))
-        Assert.StartsWith("Ultimo registro Entrada " & nombre, Interfaz.Ejecutar(Function() F1().ToolStripStatusLabel1.Text))
+        Interfaz.Ejecutar(Sub() Programa.Form1().FicharToolStripMenuItem.PerformClick())
+        Assert.Equal({cod, nombre}, Interfaz.Ejecutar(Function() {Programa.Form1().textcompro.Text, Programa.Form1().textcompro2.Text}))
+        Assert.StartsWith("Ultimo registro Entrada " & nombre, Interfaz.Ejecutar(Function() Programa.Form1().ToolStripStatusLabel1.Text))
         File.WriteAllText(Dedo, "dedo " & nombre)
-        Interfaz.Ejecutar(Sub() F1().Button1.PerformClick())
-        Assert.StartsWith("Ultimo registro Salida " & nombre, Interfaz.Ejecutar(Function() F1().ToolStripStatusLabel1.Text))
+        Interfaz.Ejecutar(Sub() Programa.Form1().Button1.PerformClick())
+        Assert.StartsWith("Ultimo registro Salida " & nombre, Interfaz.Ejecutar(Function() Programa.Form1().ToolStripStatusLabel1.Text))
         Dim t = Fichajes(cod)
         Assert.Equal({"Entrada", "Salida"}, {t.Rows(0)("ES"), t.Rows(1)("ES")})
         Assert.Equal(nombre, t.Rows(0)("Usuario"))
@@ -111,8 +104,8 @@ Public Class HuellaPruebas
     Public Sub Un_dedo_desconocido_muestra_Desconocido_y_no_anota_nada()
         Dim antes = Programa.Sql("SELECT COUNT(*) FROM fichajes").Rows(0)(0)
         File.WriteAllText(Dedo, "nadie " & Guid.NewGuid().ToString())
-        Interfaz.Ejecutar(Sub() F1().MarcarFichajeToolStripMenuItem.PerformClick())
-        Assert.Equal({"----", "Desconocido"}, Interfaz.Ejecutar(Function() {F1().textcompro.Text, F1().textcompro2.Text}))
+        Interfaz.Ejecutar(Sub() Programa.Form1().MarcarFichajeToolStripMenuItem.PerformClick())
+        Assert.Equal({"----", "Desconocido"}, Interfaz.Ejecutar(Function() {Programa.Form1().textcompro.Text, Programa.Form1().textcompro2.Text}))
         Assert.Equal(antes, Programa.Sql("SELECT COUNT(*) FROM fichajes").Rows(0)(0))
     End Sub
 
@@ -121,23 +114,22 @@ Public Class HuellaPruebas
         Dim nombre = "Comp" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim cod = Alta(nombre, "dedo " & nombre)(0)
         File.WriteAllText(Dedo, "dedo " & nombre)
-        Interfaz.Ejecutar(Sub() F1().ComprobacionDeHuellasToolStripMenuItem.PerformClick())
-        Assert.True(Interfaz.Ejecutar(Function() F1().GroupBox1.Visible))
-        Assert.Equal({cod, nombre}, Interfaz.Ejecutar(Function() {F1().textcompro.Text, F1().textcompro2.Text}))
-        Interfaz.Ejecutar(Sub() F1().ok.PerformClick())
-        Assert.False(Interfaz.Ejecutar(Function() F1().GroupBox1.Visible))
+        Interfaz.Ejecutar(Sub() Programa.Form1().ComprobacionDeHuellasToolStripMenuItem.PerformClick())
+        Assert.True(Interfaz.Ejecutar(Function() Programa.Form1().GroupBox1.Visible))
+        Assert.Equal({cod, nombre}, Interfaz.Ejecutar(Function() {Programa.Form1().textcompro.Text, Programa.Form1().textcompro2.Text}))
+        Interfaz.Ejecutar(Sub() Programa.Form1().ok.PerformClick())
+        Assert.False(Interfaz.Ejecutar(Function() Programa.Form1().GroupBox1.Visible))
         Assert.Equal(0, Fichajes(cod).Rows.Count)
         Assert.Equal(0, Programa.Sql("SELECT * FROM incidencias WHERE codusuario = @0", cod).Rows.Count)
     End Sub
 
     Private Shared Sub Incidencia(ByVal dedoTexto As String, ByVal indice As Integer, ByVal boton As String)
-        Threading.Thread.Sleep(400)
         Interfaz.Responder("listinci", Sub(f)
                                            CType(f, CalvaRio.listinci).linci.SelectedIndex = indice
                                            File.WriteAllText(Dedo, dedoTexto)
                                            Interfaz.Pulsar(boton)(f)
                                        End Sub)
-        Interfaz.Ejecutar(Sub() F1().Button2.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().Button2.PerformClick())
     End Sub
 
     <Fact>
@@ -156,7 +148,7 @@ Public Class HuellaPruebas
         t = Programa.Sql("SELECT hora_final FROM incidencias WHERE codusuario = @0", cod)
         Assert.Equal(1, t.Rows.Count)
         Assert.False(IsDBNull(t.Rows(0)(0)))
-        Assert.StartsWith("Ultima incidencia Nº 2", Interfaz.Ejecutar(Function() F1().ToolStripStatusLabel1.Text))
+        Assert.StartsWith("Ultima incidencia Nº 2", Interfaz.Ejecutar(Function() Programa.Form1().ToolStripStatusLabel1.Text))
         File.Delete(Dedo)
     End Sub
 
@@ -168,7 +160,7 @@ Public Class HuellaPruebas
                                                 c.CheckBox2.Checked = continuo
                                                 c.Button1.PerformClick()
                                             End Sub)
-        Interfaz.Ejecutar(Sub() F1().ConfiguracionToolStripMenuItem1.PerformClick())
+        Interfaz.Ejecutar(Sub() Programa.Form1().ConfiguracionToolStripMenuItem1.PerformClick())
     End Sub
 
     <Fact>
@@ -179,14 +171,14 @@ Public Class HuellaPruebas
         Try
             Configurar(Programa.Carpeta, True, True)
             Assert.Equal({Programa.Carpeta, "1", "Checked"}, Interfaz.Ejecutar(Function() {MySettings.Default.ruta_bd_h, MySettings.Default.identificaciones, MySettings.Default.Hamster2.ToString()}))
-            Assert.True(Interfaz.Ejecutar(Function() F1().CheckBox1.Checked))
+            Assert.True(Interfaz.Ejecutar(Function() Programa.Form1().CheckBox1.Checked))
             File.WriteAllText(Dedo, "dedo " & nombre)
             For i = 1 To 100
                 If Fichajes(cod).Rows.Count > 0 Then Exit For
                 Threading.Thread.Sleep(100)
             Next
             Assert.Equal(1, Fichajes(cod).Rows.Count)
-            Assert.Equal({cod, nombre}, Interfaz.Ejecutar(Function() {F1().textcompro.Text, F1().textcompro2.Text}))
+            Assert.Equal({cod, nombre}, Interfaz.Ejecutar(Function() {Programa.Form1().textcompro.Text, Programa.Form1().textcompro2.Text}))
         Finally
             Configurar(ruta, False, False)
         End Try
@@ -201,10 +193,10 @@ Public Class HuellaPruebas
 
     Private Shared Sub Identificar(ByVal administrador As Boolean, ByVal codigo As String)
         Interfaz.Ejecutar(Sub()
-                              F1().Rb1.Checked = administrador
-                              F1().Rb2.Checked = Not administrador
-                              F1().pass_usu_Ad.Text = codigo
-                              F1().Button3.PerformClick()
+                              Programa.Form1().Rb1.Checked = administrador
+                              Programa.Form1().Rb2.Checked = Not administrador
+                              Programa.Form1().pass_usu_Ad.Text = codigo
+                              Programa.Form1().Button3.PerformClick()
                           End Sub)
     End Sub
 
@@ -213,26 +205,26 @@ Public Class HuellaPruebas
         Interfaz.LimpiarMensajes()
         Interfaz.Ejecutar(Sub()
                               ' Como la deja Form1_Load con identificaciones "1" y aun sin codigos.
-                              F1().GroupBox3.Visible = True
-                              F1().pwa1.Text = "adm1" : F1().pwa2.Text = "adm1" : F1().pwy1.Text = "usu1" : F1().pwu2.Text = "usu2"
-                              F1().Button4.PerformClick()
-                              F1().pwu2.Text = "usu1"
-                              F1().Button4.PerformClick()
+                              Programa.Form1().GroupBox3.Visible = True
+                              Programa.Form1().pwa1.Text = "adm1" : Programa.Form1().pwa2.Text = "adm1" : Programa.Form1().pwy1.Text = "usu1" : Programa.Form1().pwu2.Text = "usu2"
+                              Programa.Form1().Button4.PerformClick()
+                              Programa.Form1().pwu2.Text = "usu1"
+                              Programa.Form1().Button4.PerformClick()
                           End Sub)
         Assert.Equal({"Los passwords no coinciden", "Memorizado"}, Interfaz.Mensajes)
         Assert.Equal({"adm1", "usu1"}, Interfaz.Ejecutar(Function() {MySettings.Default.cod_Admin, MySettings.Default.cod_usu}))
-        Assert.False(Interfaz.Ejecutar(Function() F1().GroupBox3.Visible))
+        Assert.False(Interfaz.Ejecutar(Function() Programa.Form1().GroupBox3.Visible))
         Identificar(True, "adm1")
-        Interfaz.Ejecutar(Sub() F1().Button5.PerformClick())
-        Assert.False(Interfaz.Ejecutar(Function() F1().MenuStrip1.Enabled))
+        Interfaz.Ejecutar(Sub() Programa.Form1().Button5.PerformClick())
+        Assert.False(Interfaz.Ejecutar(Function() Programa.Form1().MenuStrip1.Enabled))
         Identificar(False, "adm1")
         Identificar(True, "usu1")
         Assert.Equal({"Los passwords no coinciden", "Memorizado", "Codigo de Usuario erroneo", "Codigo de Adminstrador erroneo"}, Interfaz.Mensajes)
-        Assert.False(Interfaz.Ejecutar(Function() F1().MenuStrip1.Enabled))
+        Assert.False(Interfaz.Ejecutar(Function() Programa.Form1().MenuStrip1.Enabled))
         Identificar(False, "usu1")
-        Assert.Equal({"True", "False", "Sistema de Usuario"}, Interfaz.Ejecutar(Function() {F1().MenuStrip1.Enabled.ToString(), F1().ConfiguracionToolStripMenuItem.Enabled.ToString(), F1().est_Sis.Text}))
-        Interfaz.Ejecutar(Sub() F1().Button5.PerformClick())
+        Assert.Equal({"True", "False", "Sistema de Usuario"}, Interfaz.Ejecutar(Function() {Programa.Form1().MenuStrip1.Enabled.ToString(), Programa.Form1().ConfiguracionToolStripMenuItem.Enabled.ToString(), Programa.Form1().est_Sis.Text}))
+        Interfaz.Ejecutar(Sub() Programa.Form1().Button5.PerformClick())
         Identificar(True, "adm1")
-        Assert.Equal({"True", "True", "Sistema de Administrador"}, Interfaz.Ejecutar(Function() {F1().MenuStrip1.Enabled.ToString(), F1().ConfiguracionToolStripMenuItem.Enabled.ToString(), F1().est_Sis.Text}))
+        Assert.Equal({"True", "True", "Sistema de Administrador"}, Interfaz.Ejecutar(Function() {Programa.Form1().MenuStrip1.Enabled.ToString(), Programa.Form1().ConfiguracionToolStripMenuItem.Enabled.ToString(), Programa.Form1().est_Sis.Text}))
     End Sub
 End Class

@@ -100,6 +100,16 @@ Public Module Interfaz
         Return lista
     End Function
 
+    ''' <summary>Un clic del usuario en una fila de la rejilla.</summary>
+    Public Sub ClicFila(ByVal g As DataGridView, ByVal fila As Integer)
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(0, fila)})
+    End Sub
+
+    ''' <summary>Los valores de una columna de la rejilla, fila a fila.</summary>
+    Public Function Columna(ByVal g As DataGridView, ByVal nombre As String) As List(Of String)
+        Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(nombre).Value.ToString).ToList()
+    End Function
+
     Public Sub LimpiarMensajes()
         SyncLock Mensajes
             Mensajes.Clear()

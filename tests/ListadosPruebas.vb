@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports CalvaRio.My
 
 ''' <summary>
@@ -12,10 +11,6 @@ Public Class ListadosPruebas
 
     Public Sub New(ByVal p As Programa)
     End Sub
-
-    Private Shared Function F1() As CalvaRio.Form1
-        Return MyProject.Forms.Form1
-    End Function
 
     ''' <summary>Abre la ventana como lo hace el programa y, abierta, le hace la accion y la cierra.</summary>
     Private Shared Sub Ventana(Of T As Form)(ByVal abrir As Action, ByVal accion As Action(Of T))
@@ -35,7 +30,7 @@ Public Class ListadosPruebas
 
     Private Shared Sub Manual(ByVal accion As Action(Of CalvaRio.fich_man))
         ' Se cierra con su "Cerrar".
-        Ventana(Of CalvaRio.fich_man)(Sub() F1().FichajesEIncidenciasManualesToolStripMenuItem.PerformClick(), Sub(m)
+        Ventana(Of CalvaRio.fich_man)(Sub() Programa.Form1().FichajesEIncidenciasManualesToolStripMenuItem.PerformClick(), Sub(m)
             accion(m)
             m.Button5.PerformClick()
         End Sub)
@@ -57,11 +52,6 @@ Public Class ListadosPruebas
         Throw New Exception("No esta el usuario " & id)
     End Function
 
-    ''' <summary>Un clic en una fila de la rejilla.</summary>
-    Private Shared Sub ClicFila(ByVal g As DataGridView, ByVal fila As Integer)
-        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(0, fila)})
-    End Sub
-
     ''' <summary>"Cargar Fichajes" del usuario, de ayer a mañana.</summary>
     Private Shared Sub Cargar(ByVal m As CalvaRio.fich_man, ByVal id As String)
         m.usuarioslistados.SelectedIndex = Indice(m.usuarioslistados, id)
@@ -77,7 +67,7 @@ Public Class ListadosPruebas
                 m.usuarioslistados.SelectedIndex = Indice(m.usuarioslistados, id)
                 m.Button1.PerformClick()
                 Cargar(m, id)
-                ClicFila(m.DataGrid4, 0)
+                Interfaz.ClicFila(m.DataGrid4, 0)
                 Dim t = Date.Parse(marca)
                 m.n_hora.Text = t.ToString("HH:mm:ss")
                 m.mc3.SetDate(t.Date)
@@ -85,10 +75,6 @@ Public Class ListadosPruebas
             Next
         End Sub)
     End Sub
-
-    Private Shared Function Columna(ByVal g As DataGridView, ByVal nombre As String) As List(Of String)
-        Return g.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(nombre).Value)).ToList()
-    End Function
 
     ''' <summary>El ultimo "c:\Informes\Informe - fecha.csv" (bajo Mono, un nombre de archivo en la carpeta de trabajo).</summary>
     Private Shared Function UltimoInforme() As String()
@@ -102,15 +88,15 @@ Public Class ListadosPruebas
         Jornada(b, "2031-01-07 10:00")
         Dim deA, deTodos As List(Of String)
         Interfaz.LimpiarMensajes()
-        Ventana(Of CalvaRio.listfich)(Sub() F1().ListadoDeFichaesToolStripMenuItem.PerformClick(), Sub(l)
+        Ventana(Of CalvaRio.listfich)(Sub() Programa.Form1().ListadoDeFichaesToolStripMenuItem.PerformClick(), Sub(l)
             l.MC1.SetDate(New Date(2031, 1, 6))
             l.MC2.SetDate(New Date(2031, 1, 8))
             l.usuarioslistados.SelectedIndex = Indice(l.usuarioslistados, a)
             l.Button1.PerformClick()
-            deA = Columna(l.DataGrid4, "hora")
+            deA = Interfaz.Columna(l.DataGrid4, "hora")
             l.usuarioslistados.SelectedIndex = 0
             l.Button1.PerformClick()
-            deTodos = Columna(l.DataGrid4, "hora")
+            deTodos = Interfaz.Columna(l.DataGrid4, "hora")
             l.Button2.PerformClick()
         End Sub)
         Assert.Equal({"08:00:00", "12:30:00"}, deA)
@@ -130,13 +116,13 @@ Public Class ListadosPruebas
         Jornada(a, "2031-02-03 08:00", "2031-02-03 12:30", "2031-02-04 22:00", "2031-02-05 06:00")
         Dim horas As List(Of String), total As String
         Interfaz.LimpiarMensajes()
-        Ventana(Of CalvaRio.fichemp)(Sub() F1().ListadoDeFichajesEmparejadosToolStripMenuItem.PerformClick(), Sub(e)
+        Ventana(Of CalvaRio.fichemp)(Sub() Programa.Form1().ListadoDeFichajesEmparejadosToolStripMenuItem.PerformClick(), Sub(e)
             e.MC1.SetDate(New Date(2031, 2, 3))
             e.MC2.SetDate(New Date(2031, 2, 5))
             e.Button1.PerformClick()
             e.usuariosempa.SelectedIndex = Indice(e.usuariosempa, a)
             e.Button1.PerformClick()
-            horas = Columna(e.DataGrid4, "Horas_Trabajadas")
+            horas = Interfaz.Columna(e.DataGrid4, "Horas_Trabajadas")
             total = e.thoras.Text
             e.Button2.PerformClick()
         End Sub)
@@ -152,7 +138,7 @@ Public Class ListadosPruebas
         Jornada(a, "2031-03-03 08:00", "2031-03-03 12:30", "2031-03-04 09:00", "2031-03-04 17:15", "2031-03-06 09:00", "2031-03-06 10:00")
         Jornada(b, "2031-03-03 22:00", "2031-03-04 06:00")
         Dim filas As New Dictionary(Of String, String)
-        Ventana(Of CalvaRio.fichtotal)(Sub() F1().ListadoDeFichajesTotalesToolStripMenuItem.PerformClick(), Sub(t)
+        Ventana(Of CalvaRio.fichtotal)(Sub() Programa.Form1().ListadoDeFichajesTotalesToolStripMenuItem.PerformClick(), Sub(t)
             t.MC1.SetDate(New Date(2031, 3, 3))
             t.MC2.SetDate(New Date(2031, 3, 5))
             t.Button1.PerformClick()
@@ -176,13 +162,13 @@ Public Class ListadosPruebas
         Programa.Sql("INSERT INTO incidencias (codusuario, usuario, fecha, hora_inicio, hora_final, incidencia, nombre_incidencia) VALUES (@0, 'Fede', @1, '10:00:00', '11:30:00', '3', 'Incidencia')", a, Today.AddDays(-2).ToString("yyyy-MM-dd"))
         Dim filas As List(Of String), total As String
         Interfaz.LimpiarMensajes()
-        Ventana(Of CalvaRio.Listadoinci)(Sub() F1().ListadoDeIncidenciasToolStripMenuItem.PerformClick(), Sub(l)
+        Ventana(Of CalvaRio.Listadoinci)(Sub() Programa.Form1().ListadoDeIncidenciasToolStripMenuItem.PerformClick(), Sub(l)
             l.MC1.SetDate(Today.AddDays(-3))
             l.MC2.SetDate(Today.AddDays(1))
             l.Button1.PerformClick()
             l.usuariosempa.SelectedIndex = Indice(l.usuariosempa, a)
             l.Button1.PerformClick()
-            filas = Columna(l.DataGrid4, "Horas_de_Incidencia")
+            filas = Interfaz.Columna(l.DataGrid4, "Horas_de_Incidencia")
             total = l.thoras.Text
             l.Button2.PerformClick()
         End Sub)
@@ -199,11 +185,11 @@ Public Class ListadosPruebas
         Dim a = Alta(na), b = Alta(nb)
         Jornada(a, Today.ToString("yyyy-MM-dd") & " 08:00")
         Dim antes, despues As Object()
-        Ventana(Of CalvaRio.empleact)(Sub() F1().Button6.PerformClick(), Sub(e)
+        Ventana(Of CalvaRio.empleact)(Sub() Programa.Form1().Button6.PerformClick(), Sub(e)
             antes = {e.ListBox1.Items.Contains(na), e.ListBox2.Items.Contains(nb), e.ListBox1.Items.Count, e.emplet.Text}
             ' Hugo ficha (como "Fichar" de fich_man) con la ventana abierta.
-            F1().tipo = "Fichaje"
-            F1().UserIdentifymanual(b)
+            Programa.Form1().tipo = "Fichaje"
+            Programa.Form1().UserIdentifymanual(b)
             e.Button1.PerformClick()
             despues = {e.ListBox1.Items.Contains(nb), e.ListBox1.Items.Count, e.emplet.Text}
         End Sub)
@@ -221,12 +207,12 @@ Public Class ListadosPruebas
             m.Button2.PerformClick()
         End Sub)
         Dim antes, despues As Boolean
-        Ventana(Of CalvaRio.empleinci)(Sub() F1().Button7.PerformClick(), Sub(e)
+        Ventana(Of CalvaRio.empleinci)(Sub() Programa.Form1().Button7.PerformClick(), Sub(e)
             antes = e.ListBox1.Items.Contains(n & vbTab & "Incidencia")
             ' La segunda marca de la incidencia (como "Incidencia" de fich_man) le pone hora final.
-            F1().inci = 5
-            F1().tipo = "Incidencia"
-            F1().UserIdentifymanual(a)
+            Programa.Form1().inci = 5
+            Programa.Form1().tipo = "Incidencia"
+            Programa.Form1().UserIdentifymanual(a)
             e.Button1.PerformClick()
             despues = e.ListBox1.Items.Contains(n & vbTab & "Incidencia")
         End Sub)
@@ -247,10 +233,10 @@ Public Class ListadosPruebas
             ' Otra hora para la entrada de hoy; se elimina la salida y vuelve a estar dentro.
             Cargar(m, a)
             Assert.Equal(2, m.DataGrid4.RowCount)
-            ClicFila(m.DataGrid4, 0)
+            Interfaz.ClicFila(m.DataGrid4, 0)
             m.n_hora.Text = "07:45:00"
             m.Button3.PerformClick()
-            ClicFila(m.DataGrid4, 1)
+            Interfaz.ClicFila(m.DataGrid4, 1)
             m.Button4.PerformClick()
             estados.Add(m.estadoact.Text)
             m.linci.SelectedIndex = 2
