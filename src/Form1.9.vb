@@ -416,9 +416,9 @@ Partial Public Class Form1
                 Catch
                 End Try
 
-                ' Only rows with a non-empty Hora_final are listed. Rows with no end time are
+                ' Only rows with no Hora_final (incidences still open) are listed. Ended ones are
                 ' passed over.
-                If horfin = "" Then
+                If horfin <> "" Then
                     'Nada
                 Else
 

@@ -191,7 +191,7 @@ Public Class fich_man
         ' ID identifies a single record, so at most one row is expected.
         While myReader.Read()
             id_fich.Text = myReader("id")
-            n_hora.Text = myReader("hora")
+            n_hora.Text = Format(CDate(myReader("hora")), "HH:mm:ss")
             n_fecha.Text = myReader("fecha")
             ' SetDate raises mc3_DateChanged whenever the date differs from the current selection,
             ' which rewrites n_fecha as yyyy-MM-dd. If the date is unchanged, n_fecha keeps the
@@ -222,7 +222,7 @@ Public Class fich_man
         Dim myReader As IDataReader = comando.ExecuteReader
         While myReader.Read()
             id_fich.Text = myReader("id")
-            n_hora.Text = myReader("hora")
+            n_hora.Text = Format(CDate(myReader("hora")), "HH:mm:ss")
             n_fecha.Text = myReader("fecha")
             mc3.SetDate(myReader("fecha"))
         End While
@@ -247,7 +247,7 @@ Public Class fich_man
         Dim myReader As IDataReader = comando.ExecuteReader
         While myReader.Read()
             id_fich.Text = myReader("id")
-            n_hora.Text = myReader("hora")
+            n_hora.Text = Format(CDate(myReader("hora")), "HH:mm:ss")
             n_fecha.Text = myReader("fecha")
             mc3.SetDate(myReader("fecha"))
         End While
@@ -272,7 +272,7 @@ Public Class fich_man
         Dim myReader As IDataReader = comando.ExecuteReader
         While myReader.Read()
             id_fich.Text = myReader("id")
-            n_hora.Text = myReader("hora")
+            n_hora.Text = Format(CDate(myReader("hora")), "HH:mm:ss")
             n_fecha.Text = myReader("fecha")
             mc3.SetDate(myReader("fecha"))
         End While

@@ -132,6 +132,7 @@ Partial Class listusu
         '
         Me.email.Location = New System.Drawing.Point(120, 127)
         Me.email.Name = "email"
+        Me.email.ReadOnly = True
         Me.email.Size = New System.Drawing.Size(200, 20)
         Me.email.TabIndex = 9
         '
@@ -148,6 +149,7 @@ Partial Class listusu
         '
         Me.falta.Location = New System.Drawing.Point(120, 155)
         Me.falta.Name = "falta"
+        Me.falta.ReadOnly = True
         Me.falta.Size = New System.Drawing.Size(200, 20)
         Me.falta.TabIndex = 11
         '
@@ -164,6 +166,7 @@ Partial Class listusu
         '
         Me.ANACIMIENTO.Location = New System.Drawing.Point(450, 15)
         Me.ANACIMIENTO.Name = "ANACIMIENTO"
+        Me.ANACIMIENTO.ReadOnly = True
         Me.ANACIMIENTO.Size = New System.Drawing.Size(190, 20)
         Me.ANACIMIENTO.TabIndex = 13
         '

@@ -8,10 +8,7 @@ Public Class listusu
         nombre.ReadOnly = Not editable
         apellidos.ReadOnly = Not editable
         telefono.ReadOnly = Not editable
-        email.ReadOnly = Not editable
-        falta.ReadOnly = Not editable
         CARGO.ReadOnly = Not editable
-        ANACIMIENTO.ReadOnly = Not editable
         INFOEXTRA.ReadOnly = Not editable
         horario.Enabled = editable
         departamento.Enabled = editable

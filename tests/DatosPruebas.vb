@@ -30,7 +30,7 @@ Public Class DatosPruebas
             Programa.Sql("INSERT INTO usuarios(nombre,apellidos,telefono,fechaalta,email,anacimiento,cargo,infoextra,departamento,seccion,horario,df,activo) values(@0,'Ruiz','600','2026-01-02','a@b.es','1980','Jefe','nada','0','0','0','f','1')", nombre)
         Next
         Dim id = CStr(Programa.Sql("SELECT id FROM usuarios WHERE nombre = @0", n(1)).Rows(0)(0))
-        Dim visto As String = Nothing, tras As List(Of String) = Nothing
+        Dim visto As String = Nothing, editable As String = Nothing, tras As List(Of String) = Nothing
         Interfaz.Responder("listusu", _
             Sub(f)
                 Dim l = CType(f, CalvaRio.listusu)
@@ -38,6 +38,8 @@ Public Class DatosPruebas
                 Pulsar(l.DataGrid1, "id", id)
                 visto = l.cod.Text & " " & l.nombre.Text & " " & l.CARGO.Text & " " & l.nombre.ReadOnly
                 l.modi.PerformClick()
+                ' Guardar no lleva email, fecha de alta ni año de nacimiento: siguen sin poderse cambiar.
+                editable = l.nombre.ReadOnly & " " & l.email.ReadOnly & " " & l.falta.ReadOnly & " " & l.ANACIMIENTO.ReadOnly
                 l.nombre.Text = "Nuevo" & n(1)
                 l.telefono.Text = "699"
                 l.Activo.Checked = False
@@ -47,6 +49,7 @@ Public Class DatosPruebas
             End Sub)
         Interfaz.Ejecutar(Sub() Programa.Form1().ListadoDeUsuariosToolStripMenuItem.PerformClick())
         Assert.Equal(id & " " & n(1) & " Jefe True", visto)
+        Assert.Equal("False True True True", editable)
         Dim fila = Programa.Sql("SELECT nombre, telefono, activo FROM usuarios WHERE id = @0", id).Rows(0)
         Assert.Equal({"Nuevo" & n(1), "699", "0"}, {fila(0), fila(1), fila(2)})
         Assert.Contains("Nuevo" & n(1), tras)

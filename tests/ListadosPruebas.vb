@@ -198,7 +198,7 @@ Public Class ListadosPruebas
     End Sub
 
     <Fact>
-    Public Sub Empleados_en_incidencia_lista_las_incidencias_con_hora_final_y_Actualizar_recarga()
+    Public Sub Empleados_en_incidencia_lista_las_incidencias_abiertas_y_Actualizar_recarga()
         Dim n = "Ines"
         Dim a = Alta(n)
         Manual(Sub(m)
@@ -216,8 +216,8 @@ Public Class ListadosPruebas
             e.Button1.PerformClick()
             despues = e.ListBox1.Items.Contains(n & vbTab & "Incidencia")
         End Sub)
-        Assert.False(antes)
-        Assert.True(despues)
+        Assert.True(antes)
+        Assert.False(despues)
     End Sub
 
     <Fact>
@@ -250,5 +250,18 @@ Public Class ListadosPruebas
         Dim inc = Programa.Sql("SELECT incidencia, hora_final FROM incidencias WHERE codusuario = @0", a)
         Assert.Equal("2", inc.Rows(0)(0))
         Assert.True(IsDBNull(inc.Rows(0)(1)))
+        ' Una marca antes de las 10 como la escribe el programa (H:mm:ss); solo se le cambia el dia.
+        Programa.Sql("UPDATE fichajes SET hora = '9:00:00' WHERE codusuario = @0", a)
+        Dim caja As String = Nothing
+        Manual(Sub(m)
+            Cargar(m, a)
+            Interfaz.ClicFila(m.DataGrid4, 0)
+            caja = m.n_hora.Text
+            m.mc3.SetDate(Today.AddDays(-1))
+            m.Button3.PerformClick()
+        End Sub)
+        Assert.Equal("09:00:00", caja)
+        fich = Programa.Sql("SELECT DATE_FORMAT(fecha, '%Y-%m-%d'), hora FROM fichajes WHERE codusuario = @0", a)
+        Assert.Equal({Today.AddDays(-1).ToString("yyyy-MM-dd"), "09:00:00"}, fich.Rows(0).ItemArray.Select(Function(x) CStr(x)))
     End Sub
 End Class
