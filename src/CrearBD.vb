@@ -79,6 +79,7 @@ Public Class CrearBD
                 SqlCommand.ExecuteNonQuery()
             Catch
                 MsgBox("Error de Conexion.")
+                DBC.Close()
                 Exit Sub
             End Try
 
@@ -87,7 +88,7 @@ Public Class CrearBD
             ' Each table is created with only an auto-increment id and then gains its columns one
             ' ALTER at a time. The column order in the table follows the order of these
             ' statements.
-            Sql = "CREATE TABLE `DCPR`.`USUARIOS` (  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+            Sql = "CREATE TABLE `DCPR`.`USUARIOS` (  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
 
             SqlCommand = New MySqlCommand
             SqlCommand.CommandText = Sql
@@ -186,7 +187,7 @@ Public Class CrearBD
 
             ' empresa is meant to hold a single row, seeded below. The file column is MEDIUMBLOB,
             ' so it can hold up to 16 MB minus one byte.
-            Sql = "CREATE TABLE `DCPR`.`empresa`(  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+            Sql = "CREATE TABLE `DCPR`.`empresa`(  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
             SqlCommand = New MySqlCommand
             SqlCommand.CommandText = Sql
             SqlCommand.CommandType = CommandType.Text
@@ -242,7 +243,7 @@ Public Class CrearBD
 
             ' CONFITERMINALES has only an IP column, and it is filled below with empty strings
             ' rather than NULL.
-            Sql = "CREATE TABLE `DCPR`.`CONFITERMINALES` (  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+            Sql = "CREATE TABLE `DCPR`.`CONFITERMINALES` (  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
             SqlCommand = New MySqlCommand
             SqlCommand.CommandText = Sql
             SqlCommand.CommandType = CommandType.Text
@@ -269,7 +270,7 @@ Public Class CrearBD
             Loop While x <= 5
 
             ' DEPARTAMENTOS starts with no rows. Nothing here links it to secciones.
-            Sql = "CREATE TABLE `DCPR`.`DEPARTAMENTOS` (  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+            Sql = "CREATE TABLE `DCPR`.`DEPARTAMENTOS` (  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
             SqlCommand = New MySqlCommand
             SqlCommand.CommandText = Sql
             SqlCommand.CommandType = CommandType.Text
@@ -283,7 +284,7 @@ Public Class CrearBD
             SqlCommand.ExecuteNonQuery()
 
             PB.Value = 35
-            Sql = "CREATE TABLE `DCPR`.`secciones` (  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+            Sql = "CREATE TABLE `DCPR`.`secciones` (  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
             SqlCommand = New MySqlCommand
             SqlCommand.CommandText = Sql
             SqlCommand.CommandType = CommandType.Text
@@ -308,7 +309,7 @@ Public Class CrearBD
 
             ' CONFIGURACION is a list of single values addressed by id. The loop below decides how
             ' many slots exist.
-            Sql = "CREATE TABLE `DCPR`.`CONFIGURACION` (  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+            Sql = "CREATE TABLE `DCPR`.`CONFIGURACION` (  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
             SqlCommand = New MySqlCommand
             SqlCommand.CommandText = Sql
             SqlCommand.CommandType = CommandType.Text
@@ -341,7 +342,7 @@ Public Class CrearBD
             SqlCommand.Connection = DBC
             SqlCommand.ExecuteNonQuery()
 
-            Sql = "CREATE TABLE `DCPR`.`Tipos_Incidencia` (  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+            Sql = "CREATE TABLE `DCPR`.`Tipos_Incidencia` (  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
             SqlCommand = New MySqlCommand
             SqlCommand.CommandText = Sql
             SqlCommand.CommandType = CommandType.Text
@@ -368,7 +369,7 @@ Public Class CrearBD
             Loop While y <= 9
             ' In fichajes, Fecha is a DATE but Hora is text. Anything sorting or comparing times
             ' reads the stored strings as they are.
-            Sql = "CREATE TABLE `DCPR`.`fichajes` (  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+            Sql = "CREATE TABLE `DCPR`.`fichajes` (  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
             SqlCommand = New MySqlCommand
             SqlCommand.CommandText = Sql
             SqlCommand.CommandType = CommandType.Text
@@ -420,7 +421,7 @@ Public Class CrearBD
             ' Horarios gets seven groups of six columns, one group for each prefix letter L, M, X,
             ' J, V, S and D. Each group has HE1, HS1, HE2, HS2, L and RM, giving 7 × 6 = 42
             ' columns, all varchar(10).
-            Sql = "CREATE TABLE `DCPR`.`Horarios` (  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+            Sql = "CREATE TABLE `DCPR`.`Horarios` (  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
             SqlCommand = New MySqlCommand
             SqlCommand.CommandText = Sql
             SqlCommand.CommandType = CommandType.Text
@@ -699,7 +700,7 @@ Public Class CrearBD
 
             ' The incidencias columns are added in this order: codusuario, Usuario, Fecha,
             ' Hora_Inicio, Hora_Final, Incidencia, nombre_incidencia.
-            Sql = "CREATE TABLE `DCPR`.`incidencias` (  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+            Sql = "CREATE TABLE `DCPR`.`incidencias` (  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
             SqlCommand = New MySqlCommand
             SqlCommand.CommandText = Sql
             SqlCommand.CommandType = CommandType.Text

@@ -36,10 +36,16 @@ Partial Public Class Form1
             comando.ExecuteNonQuery()
 
 
-            ' The fingerprint store is a separate file outside MySQL. It is deleted only after
-            ' the DROP has succeeded, so if Kill throws, the database is already gone and the
-            ' file is left behind.
-            Kill("c:\infoDCPR\dcprhubc.fdb")
+            ' The fingerprint store is a separate file outside MySQL, deleted only after the DROP
+            ' has succeeded. With no file there is nothing to delete; a file that cannot be
+            ' deleted is reported and the program ends, as the database is already gone.
+            Try
+                Kill("c:\infoDCPR\dcprhubc.fdb")
+            Catch ex As FileNotFoundException
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
+                End
+            End Try
 
             Select Case idioma
                 Case Is = 0
@@ -265,7 +271,10 @@ Partial Public Class Form1
 
         For v = 0 To j - 1
             For a = 0 To g - 1
-                newline = newline & datgr.Item(a, v).Value & ";"
+                ' A value holding the separator or a quote goes between quotes, its quotes doubled.
+                Dim celda As String = datgr.Item(a, v).Value & ""
+                If InStr(celda, ";") > 0 Or InStr(celda, """") > 0 Then celda = """" & Replace(celda, """", """""") & """"
+                newline = newline & celda & ";"
             Next
             newline = Mid(newline, 1, newline.ToString.Length - 1)
             writer.WriteLine(newline)

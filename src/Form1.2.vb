@@ -85,10 +85,13 @@ Partial Public Class Form1
         ToolStripStatusLabel1.Text = aja
 
         If Not aja = "" Then
-            ' A result of 0 counts as saved; any other result adds no message.
+            ' A result of 0 counts as saved; any other result is an error.
             If NSDK.NSDK_SaveDB(aja) = 0 Then
                 ListBox1.Items.Add("La base de datos de huellas se grabo correctamente !")
                 ToolStripStatusLabel1.Text = "Guardado Correctamente"
+            Else
+                ListBox1.Items.Add("Error grabando la base de datos!")
+                ToolStripStatusLabel1.Text = "Error Guardando"
             End If
         Else
             ListBox1.Items.Add("Error grabando la base de datos!")
@@ -151,7 +154,7 @@ Partial Public Class Form1
         ' All columns are varchar, so Horas_Trabajadas holds text such as "26:30:00" and can
         ' exceed 24 hours.
         sql4 = "CREATE TABLE `DCPR`.`" & tablaxx & "` (" & _
-                    "  `id` int(11) NULL AUTO_INCREMENT," & _
+                    "  `id` int(11) NOT NULL AUTO_INCREMENT," & _
                     "  PRIMARY KEY (`id`)" & _
                     ") ENGINE=InnoDB;"
 
@@ -250,8 +253,8 @@ Partial Public Class Form1
             MysqlConn2 = New MySqlCommand
             MysqlConn2.Connection = DBCon
             ' BETWEEN includes both end dates; the dates are bound as the raw text of the two
-            ' fields.
-            MysqlConn2.CommandText = "SELECT * FROM fichajes where (codusuario = @codusuario) and (fecha between @fecha1 And @fecha2)"
+            ' fields. Rows come in time order, so each exit pairs with the entry before it.
+            MysqlConn2.CommandText = "SELECT * FROM fichajes where (codusuario = @codusuario) and (fecha between @fecha1 And @fecha2) order by fecha, time(hora)"
             MysqlConn2.Parameters.AddWithValue("@codusuario", aux1)
             MysqlConn2.Parameters.AddWithValue("@fecha1", My.Forms.fichtotal.fechalistadosemp1.Text)
             MysqlConn2.Parameters.AddWithValue("@fecha2", My.Forms.fichtotal.fechalistadosemp2.Text)
@@ -271,7 +274,7 @@ Partial Public Class Form1
                 ES = msMysqlConn2("ES")
 
 
-                ' Rows are paired as they arrive: an entry sets the start, and any other ES value
+                ' Rows are paired in time order: an entry sets the start, and any other ES value
                 ' closes the span from the last entry.
                 If ES = "Entrada" Then
 
@@ -350,10 +353,10 @@ Partial Public Class Form1
             segundov3 = "0"
 
 
-            ' Total hours are 24 * (Day - 1) + Hour; 26h30m lands on Day 2, Hour 2, giving 24 + 2
-            ' = 26 and "26:30:00".
-            If horasTrabajadas.Day > 1 Then
-                ulti = 24 * (horasTrabajadas.Day - 1)
+            ' Total hours are 24 * (whole days since the starting day) + Hour; 26h30m lands one day
+            ' on, Hour 2, giving 24 + 2 = 26 and "26:30:00", and a month or more keeps its days.
+            If (horasTrabajadas - Date.MinValue).Days > 0 Then
+                ulti = 24 * (horasTrabajadas - Date.MinValue).Days
             End If
 
             ulti = Int(ulti) + horasTrabajadas.Hour

@@ -190,9 +190,9 @@ Bupdate:
                     comando.Connection = DBCon
 
                     comando.ExecuteNonQuery()
-                    ' This stores versionbd in row 4. The local bdnec is then set by hand so the
-                    ' loop goes on to the 1.13 step.
-                    UPDATE_CONFIGURACION(versionbd, 4)
+                    ' This stores 1.13 in row 4, so a failed 1.13 step runs again at the next start.
+                    ' The local bdnec is then set by hand so the loop goes on to the 1.13 step.
+                    UPDATE_CONFIGURACION("1.13", 4)
                     bdnec = "1.13"
                     GoTo Bupdate
                 Case "1.13"
@@ -201,7 +201,7 @@ Bupdate:
                     DBCon.Open()
                     Dim consul As String
 
-                    consul = "CREATE TABLE `DCPR`.`empresa`(  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
+                    consul = "CREATE TABLE `DCPR`.`empresa`(  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
                     Dim comand As New MySqlCommand
                     comand.CommandText = consul
                     comand.CommandType = CommandType.Text
@@ -264,6 +264,8 @@ Bupdate:
 
             End Select
 ubupdate:
+            ' Read again, so the label shows the version the upgrade stored.
+            recuperar_configuracion(4)
 
             Select Case idioma
                 Case 0
@@ -582,10 +584,13 @@ ubupdate:
 
         If r <> "" Then ' Si hay algo hacemos
 
-            ' A return of 0 is taken as a successful load.
+            ' A return of 0 is taken as a successful load; any other return is an error.
             If NSDK_LoadDB(r) = 0 Then
                 ListBox1.Items.Add("Se cargo la base de Datos de Huellas Correctamente !")
                 ToolStripStatusLabel1.Text = "Cargado Correctamente"
+            Else
+                ListBox1.Items.Add("Error Cargando la base de datos de huella, quizas aun no existe !")
+                ToolStripStatusLabel1.Text = "Error Cargando Huellas"
             End If
         Else
             ListBox1.Items.Add("Error Cargando la base de datos de huella, quizas aun no existe !")

@@ -79,7 +79,7 @@ Partial Public Class Form1
                 selectCommand2.Parameters.AddWithValue("@fecha2", .fechalistados2.Text)
             Else
                 selectCommand2.CommandText = "SELECT usuario,fecha,hora,ES FROM fichajes where (codusuario = @codusuario)and (fecha between @fecha1 And @fecha2)"
-                selectCommand2.Parameters.AddWithValue("@codusuario", CStr(.usuarioslistados.SelectedIndex))
+                selectCommand2.Parameters.AddWithValue("@codusuario", If(v, ""))
                 selectCommand2.Parameters.AddWithValue("@fecha1", .fechalistados1.Text)
                 selectCommand2.Parameters.AddWithValue("@fecha2", .fechalistados2.Text)
             End If

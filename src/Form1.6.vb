@@ -64,7 +64,7 @@ Partial Public Class Form1
             Dim cmd5 As New MySqlCommand
             Dim DBReader3 As IDataReader
             cmd5.Connection = DBCon
-            cmd5.CommandText = "SELECT * FROM incidencias where (codusuario = '" & x & "') and (incidencia = '" & inci & "');"
+            cmd5.CommandText = "SELECT * FROM incidencias where (codusuario = '" & x & "') and (incidencia = '" & inci & "') order by id;"
             cmd5.CommandType = CommandType.Text
 
             Try
@@ -76,8 +76,8 @@ Partial Public Class Form1
 
             Dim horainicio, horafinal As String
             Dim idinci As Integer
-            ' Only the last row returned survives the loop. Its id, start and end decide whether
-            ' this punch closes an open incidence or starts a new one.
+            ' Rows come oldest first, so only the newest survives the loop. Its id, start and end
+            ' decide whether this punch closes an open incidence or starts a new one.
             While DBReader3.Read
                 horainicio = ""
                 horafinal = Nothing
@@ -245,11 +245,11 @@ Partial Public Class Form1
 
             Dim fich1 As Date
             Dim dia As String
-            fich1 = Format(Now.Date, "dd/MM/yyyy")
-            ' Weekday counts 1 to 7 from the machine's first day of the week, and that number
-            ' alone picks the column group below. On a system whose week starts on Monday, a
-            ' Monday gives 1 and reads the "l" columns.
-            dia = Weekday(fich1, FirstDayOfWeek.System)
+            fich1 = Now.Date
+            ' Weekday counts 1 to 7 from Monday, whatever the machine's first day of the week, and
+            ' that number alone picks the column group below: a Monday gives 1 and reads the "l"
+            ' columns.
+            dia = Weekday(fich1, FirstDayOfWeek.Monday)
             Dim a As Date
             Dim chorlhe1 As String
             Dim chorlhs1 As String
@@ -324,12 +324,15 @@ Partial Public Class Form1
             DBReader1 = Nothing
 
             DBCon.Close()
+            ' A punch that no branch below measures stores zero, not the previous punch's values.
+            retraso = "00:00"
+            anticipo = "00:00"
             Select Case Estado
                 Case "Entrada"
                     ' The horarios strings are converted to Date for these comparisons. They and
                     ' horaactual all sit on the same default day, so only the time of day counts.
                     ' Before hs1 the punch is measured against he1, and before hs2 against he2. At
-                    ' or after hs2, retraso and anticipo keep the values from the previous call.
+                    ' or after hs2, retraso and anticipo stay at the zero set above.
                     If horaactual < chorlhs1 Then
                         If horaactual > chorlhe1 Then
                             a = (chorlhe1)
@@ -366,7 +369,7 @@ Partial Public Class Form1
 
                 Case "Salida"
                     ' Exits are split at he2. Before it the punch is measured against hs1, and
-                    ' after it against hs2. A punch exactly at he2 sets neither value. Leaving
+                    ' after it against hs2. A punch exactly at he2 keeps both at zero. Leaving
                     ' before the span end goes into retraso and leaving after it goes into
                     ' anticipo. For example, with hs1 at 13:00 a punch at 12:40 stores
                     ' sTiempo(12:40, 13:00) as retraso.

@@ -26,7 +26,7 @@ Partial Public Class Form1
             Case 1
 
                 listinci.linci.Items.Add("Select Type of Incidence")
-                fich_man.linci.Items.Add("Escoja Tipo de Incidencia")
+                fich_man.linci.Items.Add("Select Type of Incidence")
 
         End Select
         listinci.linci.SelectedIndex = 0
@@ -103,7 +103,7 @@ Partial Public Class Form1
                 listfich.usuarioslistados.Items.Add("All Users")
                 fichemp.usuariosempa.Items.Add("Select User")
                 Listadoinci.usuariosempa.Items.Add("Select User")
-                fich_man.usuarioslistados.Items.Add("Todos los usuarios")
+                fich_man.usuarioslistados.Items.Add("All Users")
         End Select
         ' Index 0 is the "all users" or "select user" prompt in each list, so real users start at
         ' index 1.
@@ -309,24 +309,24 @@ Partial Public Class Form1
 
                 .cod.Text = myreader("id")
                 .nombre.Text = myreader("nombre")
-                ' A failure reading APELLIDOS is ignored and leaves the previous text in place.
-                ' The other fields have no such guard.
+                ' A failure reading APELLIDOS leaves the field empty, not the previous row's text.
+                ' The other fields show a NULL as empty text.
                 Try
                     .apellidos.Text = myreader("APELLIDOS")
                 Catch
-
+                    .apellidos.Text = ""
                 End Try
 
-                .telefono.Text = myreader("telefono")
+                .telefono.Text = myreader("telefono") & ""
 
-                .email.Text = myreader("email")
-                .falta.Text = myreader("fechaalta")
+                .email.Text = myreader("email") & ""
+                .falta.Text = myreader("fechaalta") & ""
 
-                .CARGO.Text = myreader("CARGO")
+                .CARGO.Text = myreader("CARGO") & ""
 
-                .ANACIMIENTO.Text = myreader("ANACIMIENTO")
+                .ANACIMIENTO.Text = myreader("ANACIMIENTO") & ""
 
-                .INFOEXTRA.Text = myreader("INFOEXTRA")
+                .INFOEXTRA.Text = myreader("INFOEXTRA") & ""
 
                 ' HORARIO, DEPARTAMENTO and seccion hold list positions rather than ids.
                 ' guardarlistusuarios writes them back with SelectedIndex.

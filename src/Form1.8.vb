@@ -95,7 +95,7 @@ Partial Public Class Form1
 
         ' Every column except id is varchar(40), so the entry time, exit time and worked hours are
         ' stored as text from CStr, in the current culture's format.
-        h = ("CREATE TABLE `" & tablatemp & "` (  `id` int(11) NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;")
+        h = ("CREATE TABLE `" & tablatemp & "` (  `id` int(11) NOT NULL AUTO_INCREMENT,  PRIMARY KEY (`id`)) ENGINE=InnoDB;")
         Dim command As MySqlCommand
 
         command = New MySqlCommand
@@ -185,8 +185,9 @@ Partial Public Class Form1
 
             command3.Connection = DBCon
             ' BETWEEN includes both end dates. The dates are passed as the text shown in the date
-            ' controls, so the comparison uses that text format.
-            command3.CommandText = ("SELECT * FROM fichajes where (codusuario = @codusuario) and (fecha between @fecha1 And @fecha2)")
+            ' controls, so the comparison uses that text format. Rows come in time order, so each
+            ' exit pairs with the entry before it.
+            command3.CommandText = ("SELECT * FROM fichajes where (codusuario = @codusuario) and (fecha between @fecha1 And @fecha2) order by fecha, time(hora)")
             command3.Parameters.AddWithValue("@codusuario", If(codusu, ""))
             command3.Parameters.AddWithValue("@fecha1", fichemp.fechalistadosemp1.Text)
             command3.Parameters.AddWithValue("@fecha2", fichemp.fechalistadosemp2.Text)
@@ -209,17 +210,16 @@ Partial Public Class Form1
                 estadofich = da2("ES")
                 fecha = da2("fecha")
                 ' If the column cannot be read into a DateTime (for example a NULL value), the
-                ' Catch leaves retraso unchanged, so this row reuses the previous row's value, or
-                ' midnight on the first row.
+                ' Catch sets midnight, so this row adds nothing.
                 Try
                     retraso = da2("retraso")
                 Catch
-
+                    retraso = Nothing
                 End Try
                 Try
                     anticipo = da2("anticipo")
                 Catch
-
+                    anticipo = Nothing
                 End Try
 
                 ' Any ES value other than "Entrada" counts as an exit and is paired with the most
@@ -327,10 +327,10 @@ Partial Public Class Form1
             Dim h3sss As String = "0"
             Dim h4 As String = "0"
             ' Whole days since the starting day become hours. For example, 30 hours is held as day
-            ' 2 at 06:00, which gives 24 * (2 - 1) + 6 = 30. Only Day is read, so this is right
-            ' only while the total stays under 31 days (744 hours).
-            If ntempfi.Day > 1 Then
-                h2 = 24 * (ntempfi.Day - 1)
+            ' 2 at 06:00, which gives 24 * 1 + 6 = 30. The days are counted from the starting day,
+            ' so totals of a month or more keep their hours.
+            If (ntempfi - Date.MinValue).Days > 0 Then
+                h2 = 24 * (ntempfi - Date.MinValue).Days
             End If
             h2 = Int(h2) + ntempfi.Hour
             ' Values are padded to two digits only. Hours of 100 or more print with three digits,
@@ -355,8 +355,8 @@ Partial Public Class Form1
             Dim e2 As String = "0"
             Dim e3sss As String = "0"
             Dim e4 As String = "0"
-            If ntempfeRR.Day > 1 Then
-                e2 = 24 * (ntempfeRR.Day - 1)
+            If (ntempfeRR - Date.MinValue).Days > 0 Then
+                e2 = 24 * (ntempfeRR - Date.MinValue).Days
             End If
             e2 = Int(e2) + ntempfeRR.Hour
             If Len(e2) = 1 Then
@@ -380,8 +380,8 @@ Partial Public Class Form1
             Dim k2 As String = "0"
             Dim k3sss As String = "0"
             Dim k4 As String = "0"
-            If ntempfeANTI.Day > 1 Then
-                k2 = 24 * (ntempfeANTI.Day - 1)
+            If (ntempfeANTI - Date.MinValue).Days > 0 Then
+                k2 = 24 * (ntempfeANTI - Date.MinValue).Days
             End If
             k2 = Int(k2) + ntempfeANTI.Hour
             If Len(k2) = 1 Then

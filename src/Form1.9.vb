@@ -95,7 +95,7 @@ Partial Public Class Form1
             ' It starts with just the id key, and each column is added after it, all as
             ' varchar(40).
             strsql = "CREATE TABLE `DCPr`.`" & tabla & "` (" & _
-                 "  `id` int(11) NULL AUTO_INCREMENT," & _
+                 "  `id` int(11) NOT NULL AUTO_INCREMENT," & _
                  "  PRIMARY KEY (`id`)) ENGINE=InnoDB;"
 
             Dim cmd_insert As MySqlCommand
@@ -225,9 +225,11 @@ Partial Public Class Form1
                     hfin = cons_insertinc.Item("Hora_final")
                 Catch
                 End Try
+                ' A duration that cannot be worked out counts as zero, not as the previous row's.
                 Try
                     thoras = sTiempo(hini, hfin)
                 Catch
+                    thoras = Nothing
                 End Try
                 ' The total is kept as a Date that starts at 1/1/0001 00:00 and gains each row's
                 ' hours, minutes and seconds, e.g. rows of 2:30 and 1:45 give 04:15:00. Only the

@@ -48,14 +48,15 @@ Partial Public Class Form1
     ''' <summary>
     ''' This maps the name GetVolumeSerialNumber onto the kernel32 entry point
     ''' GetVolumeInformationA. Declare marshals String arguments as ANSI, which matches the "A"
-    ''' entry point.
+    ''' entry point. The sizes are 32-bit, and the serial, length and flags are written through
+    ''' ByRef arguments.
     ''' </summary>
     Private Declare Function GetVolumeSerialNumber Lib "kernel32" Alias "GetVolumeInformationA" _
     (ByVal lpRootPathName As String, ByVal lpVolumeNameBuffer As String, _
-    ByVal nVolumeNameSize As Long, ByVal lpVolumeSerialNumber As Long, _
-    ByVal lpMaximumComponentLength As Long, ByVal lpFileSystemFlags As Long, _
+    ByVal nVolumeNameSize As Integer, ByRef lpVolumeSerialNumber As Integer, _
+    ByRef lpMaximumComponentLength As Integer, ByRef lpFileSystemFlags As Integer, _
     ByVal lpFileSystemNameBuffer As String, _
-    ByVal nFileSystemNameSize As Long) As Long
+    ByVal nFileSystemNameSize As Integer) As Integer
 
     ''' <summary>
     ''' This is read once, when the form is constructed. It holds the process working directory at

@@ -30,6 +30,10 @@ Public Class fich_man
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If usuarioslistados.SelectedIndex = 0 Then
+            MsgBox("Por favor Seleccione Usuario")
+            Exit Sub
+        End If
         If MessageBox.Show("Esta seguro de que desea realizar el fichaje ?", "Fichaje Manual", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
             Dim k, largo As Integer
             Dim caracter, iduc As String
@@ -60,6 +64,10 @@ Public Class fich_man
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        If usuarioslistados.SelectedIndex = 0 Then
+            MsgBox("Por favor Seleccione Usuario")
+            Exit Sub
+        End If
         'Variables de la incidencia manual
         If MessageBox.Show("Esta seguro de que desea realizar la incidencia ?", "Incidencia Manual", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
             Dim k, l, largo, largo2 As Integer
@@ -192,10 +200,9 @@ Public Class fich_man
         While myReader.Read()
             id_fich.Text = myReader("id")
             n_hora.Text = Format(CDate(myReader("hora")), "HH:mm:ss")
-            n_fecha.Text = myReader("fecha")
+            n_fecha.Text = Format(myReader("fecha"), "yyyy-MM-dd")
             ' SetDate raises mc3_DateChanged whenever the date differs from the current selection,
-            ' which rewrites n_fecha as yyyy-MM-dd. If the date is unchanged, n_fecha keeps the
-            ' text produced from the database value.
+            ' which rewrites n_fecha as yyyy-MM-dd, the same text set just above.
             mc3.SetDate(myReader("fecha"))
         End While
         Form1.DBCon.Close()
@@ -223,7 +230,7 @@ Public Class fich_man
         While myReader.Read()
             id_fich.Text = myReader("id")
             n_hora.Text = Format(CDate(myReader("hora")), "HH:mm:ss")
-            n_fecha.Text = myReader("fecha")
+            n_fecha.Text = Format(myReader("fecha"), "yyyy-MM-dd")
             mc3.SetDate(myReader("fecha"))
         End While
         Form1.DBCon.Close()
@@ -248,7 +255,7 @@ Public Class fich_man
         While myReader.Read()
             id_fich.Text = myReader("id")
             n_hora.Text = Format(CDate(myReader("hora")), "HH:mm:ss")
-            n_fecha.Text = myReader("fecha")
+            n_fecha.Text = Format(myReader("fecha"), "yyyy-MM-dd")
             mc3.SetDate(myReader("fecha"))
         End While
         Form1.DBCon.Close()
@@ -273,7 +280,7 @@ Public Class fich_man
         While myReader.Read()
             id_fich.Text = myReader("id")
             n_hora.Text = Format(CDate(myReader("hora")), "HH:mm:ss")
-            n_fecha.Text = myReader("fecha")
+            n_fecha.Text = Format(myReader("fecha"), "yyyy-MM-dd")
             mc3.SetDate(myReader("fecha"))
         End While
         Form1.DBCon.Close()
@@ -356,14 +363,14 @@ Public Class fich_man
         Dim comando = New MySqlCommand
         comando.Connection = Form1.DBCon
         ' Codusuario in Fichajes and ID in usuarios hold the same user id.
-        comando.CommandText = "SELECT * FROM `Fichajes` WHERE `Codusuario`=@idu;"
+        comando.CommandText = "SELECT * FROM `Fichajes` WHERE `Codusuario`=@idu ORDER BY `Fecha`, TIME(`Hora`);"
         comando.Parameters.AddWithValue("@idu", idu)
         comando.CommandType = CommandType.Text
         Dim myReader As IDataReader = comando.ExecuteReader
         While myReader.Read()
-            ' es ends up holding the value from the last row read. The query has no ORDER BY, so
-            ' that is whichever row the server returns last. If the user has no rows, es stays
-            ' Nothing, compares unequal to "Salida", and the user is set to 'd'.
+            ' es ends up holding the value from the last row read, the latest by date and time.
+            ' If the user has no rows, es stays Nothing, compares unequal to "Salida", and the
+            ' user is set to 'd'.
             es = myReader("es")
         End While
 

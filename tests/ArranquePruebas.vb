@@ -42,6 +42,23 @@ Public Class ArranquePruebas
     End Sub
 
     <Fact>
+    Public Sub Una_base_de_datos_1_12_se_actualiza_y_el_paso_que_falla_se_repite_en_el_arranque_siguiente()
+        ' DCPR de la version 1.12 (sin nombre_incidencia) en la que el paso de la 1.13 falla: la tabla empresa ya esta.
+        Programa.Sql("ALTER TABLE incidencias DROP COLUMN nombre_incidencia")
+        Programa.Sql("UPDATE configuracion SET valor = '1.12' WHERE id = 4")
+        Dim primera = Procesos.Lanzar(Programa.ConfigPrimerArranque, "inicio")
+        Dim version = Programa.Sql("SELECT valor FROM configuracion WHERE id = 4").Rows(0)(0)
+        Dim columna = Programa.Sql("SHOW COLUMNS FROM incidencias LIKE 'nombre_incidencia'").Rows.Count
+        Programa.Sql("DROP TABLE empresa")
+        Dim segunda = Procesos.Lanzar(Programa.ConfigPrimerArranque, "inicio")
+        Assert.Contains("FALLO EN EL ARRANQUE: Table 'empresa' already exists", primera)
+        Assert.Equal({"1.13", "1"}, {version, CStr(columna)})
+        Assert.Contains("FORM1 ABIERTO", segunda)
+        Assert.Equal("1.14", Programa.Sql("SELECT valor FROM configuracion WHERE id = 4").Rows(0)(0))
+        Assert.Equal(1, Programa.Sql("SELECT * FROM empresa").Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub Con_la_prueba_acabada_el_registro_no_deja_seguir()
         Dim salida = Procesos.Lanzar(Path.Combine(Programa.Carpeta, "config-" & Guid.NewGuid().ToString("N")), "prueba-acabada")
         Assert.Contains("MENSAJE: Fin de periodo de prueba.", salida)

@@ -26,14 +26,17 @@ Public Class DatosPruebas
     <Fact>
     Public Sub Lista_de_usuarios_muestra_todos_y_guarda_el_usuario_modificado()
         Dim n = {Nuevo(), Nuevo(), Nuevo()}
-        For Each nombre In n
+        For Each nombre In n.Take(2)
             Programa.Sql("INSERT INTO usuarios(nombre,apellidos,telefono,fechaalta,email,anacimiento,cargo,infoextra,departamento,seccion,horario,df,activo) values(@0,'Ruiz','600','2026-01-02','a@b.es','1980','Jefe','nada','0','0','0','f','1')", nombre)
         Next
+        ' El ultimo, el que la lista muestra al abrirse, sin apellidos ni los demas datos.
+        Programa.Sql("INSERT INTO usuarios(nombre,departamento,seccion,horario,df,activo) values(@0,'0','0','0','f','1')", n(2))
         Dim id = CStr(Programa.Sql("SELECT id FROM usuarios WHERE nombre = @0", n(1)).Rows(0)(0))
-        Dim visto As String = Nothing, editable As String = Nothing, tras As List(Of String) = Nothing
+        Dim visto As String = Nothing, editable As String = Nothing, tras As List(Of String) = Nothing, ultimo As String = Nothing
         Interfaz.Responder("listusu", _
             Sub(f)
                 Dim l = CType(f, CalvaRio.listusu)
+                ultimo = String.Join("|", l.nombre.Text, l.apellidos.Text, l.telefono.Text, l.email.Text, l.CARGO.Text)
                 Assert.Subset(New HashSet(Of String)(Interfaz.Columna(l.DataGrid1, "nombre")), New HashSet(Of String)(n))
                 Pulsar(l.DataGrid1, "id", id)
                 visto = l.cod.Text & " " & l.nombre.Text & " " & l.CARGO.Text & " " & l.nombre.ReadOnly
@@ -48,6 +51,8 @@ Public Class DatosPruebas
                 l.Button1.PerformClick()
             End Sub)
         Interfaz.Ejecutar(Sub() Programa.Form1().ListadoDeUsuariosToolStripMenuItem.PerformClick())
+        Programa.Sql("DELETE FROM usuarios WHERE nombre = @0", n(2))
+        Assert.Equal(n(2) & "||||", ultimo)
         Assert.Equal(id & " " & n(1) & " Jefe True", visto)
         Assert.Equal("False True True True", editable)
         Dim fila = Programa.Sql("SELECT nombre, telefono, activo FROM usuarios WHERE id = @0", id).Rows(0)

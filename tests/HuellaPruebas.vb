@@ -81,9 +81,12 @@ Public Class HuellaPruebas
     Public Sub Fichar_anota_entrada_y_luego_salida_con_retraso_y_anticipo_segun_su_horario()
         Dim nombre = "Fich" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim cod = Alta(nombre, "dedo " & nombre)(0)
-        ' Un horario propio cuya primera franja cubre todo el dia: la entrada llega tarde justo la hora del fichaje.
+        ' Un horario propio cuya primera franja cubre todo el dia de hoy: la entrada llega tarde justo la hora del
+        ' fichaje. Los demas dias (y el horario z, todos) acaban a las 00:00.
         Dim columnas = String.Join(",", "LMXJVSD".Select(Function(d) d & "HE1," & d & "HS1," & d & "HE2," & d & "HS2," & d & "L"))
-        Dim h = Programa.Sql("INSERT INTO horarios (" & columnas & ") VALUES (" & String.Join(",", Enumerable.Repeat("@0,@1,@1,@1,'1'", 7)) & "); SELECT LAST_INSERT_ID()", "00:00", "23:59").Rows(0)(0)
+        Dim hoy = (CInt(Today.DayOfWeek) + 6) Mod 7
+        Dim h = Programa.Sql("INSERT INTO horarios (" & columnas & ") VALUES (" & String.Join(",", Enumerable.Range(0, 7).Select(Function(d) If(d = hoy, "@0,@1,@1,@1,'1'", "@0,@0,@0,@0,'1'"))) & "); SELECT LAST_INSERT_ID()", "00:00", "23:59").Rows(0)(0)
+        Dim z = Programa.Sql("INSERT INTO horarios (" & columnas & ") VALUES (" & String.Join(",", Enumerable.Repeat("@0,@0,@0,@0,'1'", 7)) & "); SELECT LAST_INSERT_ID()", "00:00").Rows(0)(0)
         Programa.Sql("UPDATE usuarios SET horario = @0 WHERE id = @1", h, cod)
         File.WriteAllText(Dedo, "dedo " & nombre)
         Interfaz.Ejecutar(Sub() Programa.Form1().FicharToolStripMenuItem.PerformClick())
@@ -98,6 +101,38 @@ Public Class HuellaPruebas
         Assert.Equal(TimeSpan.Parse(t.Rows(0)("Hora")), TimeSpan.Parse(t.Rows(0)("Retraso")))
         Assert.Equal(TimeSpan.Zero, TimeSpan.Parse(t.Rows(0)("Anticipo")))
         Assert.InRange((TimeSpan.Parse("23:59") - TimeSpan.Parse(t.Rows(1)("Hora")) - TimeSpan.Parse(t.Rows(1)("Retraso"))).TotalSeconds, -1, 1)
+        ' Con el horario ya acabado la entrada no se mide: ni retraso ni anticipo, tampoco los de la salida de antes.
+        Programa.Sql("UPDATE usuarios SET horario = @0 WHERE id = @1", z, cod)
+        File.WriteAllText(Dedo, "dedo " & nombre)
+        Interfaz.Ejecutar(Sub() Programa.Form1().Button1.PerformClick())
+        Dim r = Fichajes(cod).Rows(2)
+        Assert.Equal("Entrada", r("ES"))
+        Assert.Equal({TimeSpan.Zero, TimeSpan.Zero}, {TimeSpan.Parse(r("Retraso")), TimeSpan.Parse(r("Anticipo"))})
+        Programa.Sql("UPDATE usuarios SET horario = @0 WHERE id = @1", h, cod)
+        File.WriteAllText(Dedo, "dedo " & nombre)
+        Interfaz.Ejecutar(Sub() Programa.Form1().Button1.PerformClick())
+        ' Una semana que empieza el domingo, o la fecha con el mes delante, no cambian el dia del horario.
+        Dim espanol = Interfaz.Ejecutar(Function() Threading.Thread.CurrentThread.CurrentCulture)
+        Dim domingo = CType(espanol.Clone(), Globalization.CultureInfo), mesDelante = CType(espanol.Clone(), Globalization.CultureInfo)
+        domingo.DateTimeFormat.FirstDayOfWeek = DayOfWeek.Sunday
+        mesDelante.DateTimeFormat.ShortDatePattern = "MM/dd/yyyy"
+        For Each cultura In {domingo, mesDelante}
+            File.WriteAllText(Dedo, "dedo " & nombre)
+            Interfaz.Ejecutar(Sub()
+                                  Threading.Thread.CurrentThread.CurrentCulture = cultura
+                                  Try
+                                      Programa.Form1().Button1.PerformClick()
+                                  Finally
+                                      Threading.Thread.CurrentThread.CurrentCulture = espanol
+                                  End Try
+                              End Sub)
+            t = Fichajes(cod)
+            Dim entrada = t.Rows(t.Rows.Count - 1)
+            Assert.Equal("Entrada", entrada("ES"))
+            Assert.Equal(TimeSpan.Parse(entrada("Hora")), TimeSpan.Parse(entrada("Retraso")))
+            File.WriteAllText(Dedo, "dedo " & nombre)
+            Interfaz.Ejecutar(Sub() Programa.Form1().Button1.PerformClick())
+        Next
     End Sub
 
     <Fact>
@@ -179,6 +214,14 @@ Public Class HuellaPruebas
             Next
             Assert.Equal(1, Fichajes(cod).Rows.Count)
             Assert.Equal({cod, nombre}, Interfaz.Ejecutar(Function() {Programa.Form1().textcompro.Text, Programa.Form1().textcompro2.Text}))
+            ' El dedo sigue en el lector mientras Timer3 cuenta: la ventana sigue atendida y, acabada la cuenta, lo toma.
+            File.WriteAllText(Dedo, "dedo " & nombre)
+            Assert.Equal(nombre, Interfaz.Ejecutar(Function() Programa.Form1().textcompro2.Text))
+            For i = 1 To 100
+                If Fichajes(cod).Rows.Count > 1 Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.Equal("Salida", Fichajes(cod).Rows(1)("ES"))
         Finally
             Configurar(ruta, False, False)
         End Try
@@ -187,7 +230,7 @@ Public Class HuellaPruebas
         File.WriteAllText(Dedo, "dedo " & nombre)
         Threading.Thread.Sleep(2000)
         Assert.True(File.Exists(Dedo))
-        Assert.Equal(1, Fichajes(cod).Rows.Count)
+        Assert.Equal(2, Fichajes(cod).Rows.Count)
         File.Delete(Dedo)
     End Sub
 

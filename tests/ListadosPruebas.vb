@@ -76,6 +76,17 @@ Public Class ListadosPruebas
         End Sub)
     End Sub
 
+    ''' <summary>
+    ''' 33 dias seguidos de 00:00 a 23:00 (759 horas) desde el dia dado, directos a la tabla: solo la
+    ''' primera entrada trae retraso (una hora); las demas marcas lo tienen vacio.
+    ''' </summary>
+    Private Shared Sub Meses(ByVal id As String, ByVal desde As Date)
+        For d = 0 To 32
+            Programa.Sql("INSERT INTO fichajes (codusuario, usuario, fecha, hora, ES, retraso, anticipo) VALUES (@0, 'Meses', @1, '0:00:00', 'Entrada', @2, @3), (@0, 'Meses', @1, '23:00:00', 'Salida', NULL, NULL)",
+                         id, desde.AddDays(d).ToString("yyyy-MM-dd"), If(d = 0, CObj("1:00:00"), DBNull.Value), If(d = 0, CObj("0:00:00"), DBNull.Value))
+        Next
+    End Sub
+
     ''' <summary>El ultimo "c:\Informes\Informe - fecha.csv" (bajo Mono, un nombre de archivo en la carpeta de trabajo).</summary>
     Private Shared Function UltimoInforme() As String()
         Return File.ReadAllLines(Directory.GetFiles(Programa.Carpeta, "c:\Informes\Informe - *").OrderBy(Function(x) File.GetLastWriteTime(x)).Last())
@@ -114,7 +125,9 @@ Public Class ListadosPruebas
     Public Sub Fichajes_emparejados_de_un_usuario_con_sus_horas_y_el_turno_que_pasa_la_medianoche()
         Dim a = Alta("Carla")
         Jornada(a, "2031-02-03 08:00", "2031-02-03 12:30", "2031-02-04 22:00", "2031-02-05 06:00")
-        Dim horas As List(Of String), total As String
+        Dim m = Alta("Meses")
+        Meses(m, New Date(2033, 1, 1))
+        Dim horas As List(Of String), total As String, totalesMeses As String = Nothing
         Interfaz.LimpiarMensajes()
         Ventana(Of CalvaRio.fichemp)(Sub() Programa.Form1().ListadoDeFichajesEmparejadosToolStripMenuItem.PerformClick(), Sub(e)
             e.MC1.SetDate(New Date(2031, 2, 3))
@@ -125,10 +138,17 @@ Public Class ListadosPruebas
             horas = Interfaz.Columna(e.DataGrid4, "Horas_Trabajadas")
             total = e.thoras.Text
             e.Button2.PerformClick()
+            e.MC1.SetDate(New Date(2033, 1, 1))
+            e.MC2.SetDate(New Date(2033, 2, 28))
+            e.usuariosempa.SelectedIndex = Indice(e.usuariosempa, m)
+            e.Button1.PerformClick()
+            totalesMeses = String.Join(" / ", e.thoras.Text, e.tretraso.Text, e.tanticipo.Text)
         End Sub)
         Assert.Equal("Por favor Seleccione Usuario", Interfaz.Mensajes(0))
         Assert.Equal({"4:30:00", "8:00:00"}, horas)
         Assert.Equal("Total Horas Trabajadas : 12:30:00", total)
+        ' Mas de un mes de horas, y las marcas sin retraso no repiten el de la anterior.
+        Assert.Equal("Total Horas Trabajadas : 759:00:00 / Total Horas Perdidas del Horario: 01:00:00 / Total Horas Añadidas al Horario: 00:00:00", totalesMeses)
         Assert.Equal("id;codusuario;usuario;fecha;Entrada;Salida;Horas_Trabajadas", UltimoInforme()(0))
     End Sub
 
@@ -137,6 +157,8 @@ Public Class ListadosPruebas
         Dim a = Alta("Dario"), b = Alta("Elena")
         Jornada(a, "2031-03-03 08:00", "2031-03-03 12:30", "2031-03-04 09:00", "2031-03-04 17:15", "2031-03-06 09:00", "2031-03-06 10:00")
         Jornada(b, "2031-03-03 22:00", "2031-03-04 06:00")
+        Dim m = Alta("Meses")
+        Meses(m, New Date(2034, 1, 1))
         Dim filas As New Dictionary(Of String, String)
         Ventana(Of CalvaRio.fichtotal)(Sub() Programa.Form1().ListadoDeFichajesTotalesToolStripMenuItem.PerformClick(), Sub(t)
             t.MC1.SetDate(New Date(2031, 3, 3))
@@ -145,9 +167,17 @@ Public Class ListadosPruebas
             For Each r As DataGridViewRow In t.DataGrid4.Rows
                 filas(CStr(r.Cells("codusuario").Value)) = CStr(r.Cells("Horas_Trabajadas").Value)
             Next
+            ' Mas de un mes de horas.
+            t.MC1.SetDate(New Date(2034, 1, 1))
+            t.MC2.SetDate(New Date(2034, 2, 28))
+            t.Button1.PerformClick()
+            For Each r As DataGridViewRow In t.DataGrid4.Rows
+                If CStr(r.Cells("codusuario").Value) = m Then filas(m) = CStr(r.Cells("Horas_Trabajadas").Value)
+            Next
         End Sub)
         Assert.Equal("12:45:00", filas(a))
         Assert.Equal("08:00:00", filas(b))
+        Assert.Equal("759:00:00", filas(m))
     End Sub
 
     <Fact>

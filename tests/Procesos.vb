@@ -23,6 +23,12 @@ Public Module Procesos
 
     Public Sub Main(ByVal args() As String)
         Interfaz.Eco = True
+        ' Un error del arranque (Windows Forms lo pasa a ThreadException) se escribe y el hijo acaba.
+        AddHandler System.Windows.Forms.Application.ThreadException, Sub(o, e)
+                                                                         Console.WriteLine("FALLO EN EL ARRANQUE: " & e.Exception.Message)
+                                                                         Console.Out.Flush()
+                                                                         Environment.Exit(1)
+                                                                     End Sub
         Select Case args(0)
             Case "inicio-nuevo"
                 ' Primer arranque: registro (se inicia la prueba), DCPR no existe y se abre CrearBD.
