@@ -355,9 +355,7 @@ Partial Public Class Form1
 
             ' Total hours are 24 * (whole days since the starting day) + Hour; 26h30m lands one day
             ' on, Hour 2, giving 24 + 2 = 26 and "26:30:00", and a month or more keeps its days.
-            If (horasTrabajadas - Date.MinValue).Days > 0 Then
-                ulti = 24 * (horasTrabajadas - Date.MinValue).Days
-            End If
+            ulti = 24 * (horasTrabajadas - Date.MinValue).Days
 
             ulti = Int(ulti) + horasTrabajadas.Hour
 

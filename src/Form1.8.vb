@@ -329,9 +329,7 @@ Partial Public Class Form1
             ' Whole days since the starting day become hours. For example, 30 hours is held as day
             ' 2 at 06:00, which gives 24 * 1 + 6 = 30. The days are counted from the starting day,
             ' so totals of a month or more keep their hours.
-            If (ntempfi - Date.MinValue).Days > 0 Then
-                h2 = 24 * (ntempfi - Date.MinValue).Days
-            End If
+            h2 = 24 * (ntempfi - Date.MinValue).Days
             h2 = Int(h2) + ntempfi.Hour
             ' Values are padded to two digits only. Hours of 100 or more print with three digits,
             ' such as "120:05:09".
@@ -355,9 +353,7 @@ Partial Public Class Form1
             Dim e2 As String = "0"
             Dim e3sss As String = "0"
             Dim e4 As String = "0"
-            If (ntempfeRR - Date.MinValue).Days > 0 Then
-                e2 = 24 * (ntempfeRR - Date.MinValue).Days
-            End If
+            e2 = 24 * (ntempfeRR - Date.MinValue).Days
             e2 = Int(e2) + ntempfeRR.Hour
             If Len(e2) = 1 Then
                 e2 = "0" & e2
@@ -380,9 +376,7 @@ Partial Public Class Form1
             Dim k2 As String = "0"
             Dim k3sss As String = "0"
             Dim k4 As String = "0"
-            If (ntempfeANTI - Date.MinValue).Days > 0 Then
-                k2 = 24 * (ntempfeANTI - Date.MinValue).Days
-            End If
+            k2 = 24 * (ntempfeANTI - Date.MinValue).Days
             k2 = Int(k2) + ntempfeANTI.Hour
             If Len(k2) = 1 Then
                 k2 = "0" & k2
