@@ -286,7 +286,7 @@ Partial Public Class Form1
                 textcompro.Text = ""
                 tipo = "Fichaje"
 
-                huella = NSDK.NDSK_GetHuella
+                huella = NSDK.NSDK_GetHuella
                 encontrado = Me.UserIdentify(huella)
                 Timer3.Enabled = True
             Else

@@ -791,7 +791,7 @@ Partial Public Class Form1
         tipo = "Comprobacion"
         Dim Data As String
         Dim sUserFIR As String
-        Data = NSDK.NDSK_GetHuella()
+        Data = NSDK.NSDK_GetHuella()
 
         sUserFIR = UserIdentify(Data)
     End Sub

@@ -610,7 +610,7 @@ ubupdate:
         Dim uFIR As String
 
         ' The captured fingerprint is passed to UserIdentify, which fills the id and name boxes.
-        uFIR = NDSK_GetHuella()
+        uFIR = NSDK_GetHuella()
 
         Codigo = UserIdentify(uFIR)
 
@@ -619,7 +619,7 @@ ubupdate:
 
     Function UserIdentify(ByVal sUserFIR As String) As String
         'Indentificar Usuario
-        Dim sUserID As String = NDSK_IdentifyUser(sUserFIR, 5)
+        Dim sUserID As String = NSDK_IdentifyUser(sUserFIR, 5)
         ' An empty result means no match, so the boxes show "----" and "Desconocido".
         If sUserID <> "" Then
             sUserID = sUserID

@@ -440,7 +440,7 @@ Partial Public Class Form1
         ' clock punch rather than an incidence.
         tipo = "Fichaje"
         Dim identificado As String
-        Dim template2 As String = NSDK.NDSK_GetHuella()
+        Dim template2 As String = NSDK.NSDK_GetHuella()
         identificado = UserIdentify(template2)
     End Sub
 

@@ -72,9 +72,7 @@ Partial Public Class Form1
 
         textcompro.Text = ""
         tipo = "Incidencia"
-        Dim NDSK_GetHuella, usuarioenc As String
-        NDSK_GetHuella = NSDK.NDSK_GetHuella
-        usuarioenc = UserIdentify(NDSK_GetHuella)
+        UserIdentify(NSDK.NSDK_GetHuella())
 
     End Sub
 

@@ -321,7 +321,7 @@ Partial Public Class Form1
         ' the fingerprint is read and identified.
         tipo = "Fichaje"
         Dim associeuse As String
-        Dim huellatomada As String = NSDK.NDSK_GetHuella()
+        Dim huellatomada As String = NSDK.NSDK_GetHuella()
         ' The return value is not used here.
         associeuse = UserIdentify(huellatomada)
     End Sub
@@ -348,7 +348,7 @@ Partial Public Class Form1
         ' Same flow as Button1: the menu item records a clock-in.
         tipo = "Fichaje"
         Dim associeuse As String
-        Dim huellatomada As String = NSDK.NDSK_GetHuella()
+        Dim huellatomada As String = NSDK.NSDK_GetHuella()
         associeuse = UserIdentify(huellatomada)
     End Sub
 

@@ -33,7 +33,7 @@ Module NSDK
     End Sub
 
     ''' <summary>Captura un dedo y devuelve su plantilla en texto; "" si no hay dedo.</summary>
-    Public Function NDSK_GetHuella() As String
+    Public Function NSDK_GetHuella() As String
         If objExtraction Is Nothing Then Return ""
         objExtraction.Capture()
         If objExtraction.ErrorCode <> 0 Then Return ""
@@ -48,7 +48,7 @@ Module NSDK
     End Function
 
     ''' <summary>Codigo del usuario cuya plantilla coincide con la dada; "" si no coincide ninguna.</summary>
-    Public Function NDSK_IdentifyUser(ByVal szFIR As String, ByVal nivel As Integer) As String
+    Public Function NSDK_IdentifyUser(ByVal szFIR As String, ByVal nivel As Integer) As String
         If szFIR = "" Or objMatching Is Nothing Then Return ""
         For Each h As KeyValuePair(Of String, String) In huellas
             objMatching.VerifyMatch(szFIR, h.Value)

@@ -17,7 +17,7 @@ Public Class altausuario
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim huella As String = NSDK.NDSK_GetHuella()
+        Dim huella As String = NSDK.NSDK_GetHuella()
         If huella = "" Then
             MsgBox("No se detecto ninguna huella, vuelva a intentarlo")
             Exit Sub
