@@ -269,13 +269,13 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button3_Click_1()
+    Private Sub lector_continuo()
 
         CancelCapture = False
 
 
         While CancelCapture = False
-            Dim nombfich_des, encontrado, huella As String
+            Dim huella As String
 
             ' Desmarcar CheckBox1 pone CancelCapture y el bucle acaba sin tomar otro dedo.
             While objDevice.CheckFinger = 0 And CancelCapture = False
@@ -287,7 +287,7 @@ Partial Public Class Form1
                 tipo = "Fichaje"
 
                 huella = NSDK.NSDK_GetHuella
-                encontrado = Me.UserIdentify(huella)
+                Me.UserIdentify(huella)
                 Timer3.Enabled = True
             Else
                 ' Mientras Timer3 cuenta, la ventana (y el propio Timer3) sigue atendida.

@@ -12,22 +12,17 @@ Partial Public Class Form1
         Dim dReader As IDataReader
         Dim v As String
         Dim t As Integer
-        Dim linea As String
+        Dim caracter As String
 
         Dim selectCommand As New MySqlCommand
         With fich_man
 
-            Dim DBCmd As New MySqlCommand
             ' The connection is shared by every method on this form, so it is closed before
             ' reopening. Opening an already open connection throws, and an earlier call may have
             ' left it open.
             If Not DBCon Is Nothing Then DBCon.Close()
             DBCon.Open()
 
-            With DBCmd
-                .Connection = DBCon
-
-            End With
             ' Takes the user code from the selected item as the text before its first space. For
             ' example "17 abc" has its space at position 3, so v = 2 and then v = "17". Setting i
             ' = t ends the loop at the first space. If there is no space, v stays Nothing and the
@@ -35,8 +30,8 @@ Partial Public Class Form1
             t = Len(.usuarioslistados.SelectedItem.ToString)
             For i = 1 To t
 
-                linea = Mid(.usuarioslistados.SelectedItem.ToString, i, 1)
-                If linea = " " Then
+                caracter = Mid(.usuarioslistados.SelectedItem.ToString, i, 1)
+                If caracter = " " Then
                     v = i - 1
                     v = Mid(.usuarioslistados.SelectedItem.ToString, 1, v)
                     i = t
@@ -101,9 +96,8 @@ Partial Public Class Form1
         End With
     End Sub
 
-    Public Function UserIdentifymanual(ByVal sUserFIR As String) As String
+    Public Function UserIdentifymanual(ByVal sUserID As String) As String
         Dim dReader As IDataReader
-        Dim SQL As String
 
         If Not DBCon Is Nothing Then DBCon.Close()
         DBCon.Open()
@@ -111,7 +105,7 @@ Partial Public Class Form1
         With DBCmd
             .Connection = DBCon
             .CommandText = "SELECT * FROM usuarios where id = @id"
-            .Parameters.AddWithValue("@id", sUserFIR)
+            .Parameters.AddWithValue("@id", sUserID)
             .CommandType = CommandType.Text
             Try
                 dReader = .ExecuteReader()
@@ -122,7 +116,7 @@ Partial Public Class Form1
             ' Only the last matching row's name is kept. If no row matches, both boxes keep their
             ' previous text.
             While dReader.Read()
-                textcompro.Text = sUserFIR
+                textcompro.Text = sUserID
                 textcompro2.Text = dReader("Nombre")
             End While
             dReader = Nothing
@@ -136,12 +130,12 @@ Partial Public Class Form1
 
 
                 Case "Fichaje"
-                    Call anotar_fichaje(sUserFIR)
+                    Call anotar_fichaje(sUserID)
 
 
 
                 Case "Incidencia"
-                    Call anotar_fichaje(sUserFIR)
+                    Call anotar_fichaje(sUserID)
                 Case Else
                     MsgBox(tipo)
             End Select
@@ -197,7 +191,6 @@ Partial Public Class Form1
         listusu.departamento.SelectedIndex = 0
 
         Dim dReader As IDataReader
-        Dim SQL As String
 
 
         If Not DBCon Is Nothing Then DBCon.Close()
@@ -291,7 +284,6 @@ Partial Public Class Form1
         End Select
         altausuario.seccionalta.SelectedIndex = 0
         Dim dReader As IDataReader
-        Dim SQL As String
 
 
 
@@ -364,7 +356,6 @@ Partial Public Class Form1
         listusu.horario.SelectedIndex = 0
 
         Dim dReader As IDataReader
-        Dim SQL As String
 
 
         If Not DBCon Is Nothing Then DBCon.Close()
@@ -702,7 +693,6 @@ Partial Public Class Form1
         altausuario.horarioALTA.SelectedIndex = 0
 
         Dim dReader As IDataReader
-        Dim SQL As String
 
         If Not DBCon Is Nothing Then DBCon.Close()
         DBCon.Open()
@@ -741,7 +731,6 @@ Partial Public Class Form1
     Public Sub ultid3()
         Dim valor As Integer
         Dim dReader As IDataReader
-        Dim SQL As String
         Dim nomtabla As String
         Dim DBCmd As New MySqlCommand
 
@@ -789,11 +778,7 @@ Partial Public Class Form1
         ' Clears the previous result and sets the mode before the fingerprint is read.
         textcompro.Text = ""
         tipo = "Comprobacion"
-        Dim Data As String
-        Dim sUserFIR As String
-        Data = NSDK.NSDK_GetHuella()
-
-        sUserFIR = UserIdentify(Data)
+        UserIdentify(NSDK.NSDK_GetHuella())
     End Sub
 
     Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

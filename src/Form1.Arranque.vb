@@ -338,10 +338,10 @@ ubupdate:
     End Sub
 
     ''' <summary>
-    ''' This writes YT into the valor column of the CONFIGURACION row whose ID is zt. Values go
+    ''' This writes valor into the valor column of the CONFIGURACION row whose ID is idconfig. Values go
     ''' through parameters, not string joins.
     ''' </summary>
-    Sub UPDATE_CONFIGURACION(ByVal YT As String, ByVal zt As Integer)
+    Sub UPDATE_CONFIGURACION(ByVal valor As String, ByVal idconfig As Integer)
 
         Dim comando = New MySqlCommand
 
@@ -350,8 +350,8 @@ ubupdate:
 
         comando.Connection = DBCon
         comando.CommandText = "update CONFIGURACION set valor = @valor Where ID = @id"
-        comando.Parameters.AddWithValue("@valor", YT)
-        comando.Parameters.AddWithValue("@id", zt)
+        comando.Parameters.AddWithValue("@valor", valor)
+        comando.Parameters.AddWithValue("@id", idconfig)
         comando.CommandType = CommandType.Text
         comando.ExecuteNonQuery()
         DBCon.Close()
@@ -534,7 +534,6 @@ ubupdate:
     Private Sub Conexion()
 
         Dim Cadena_de_Conexion As String
-        Dim final As Boolean = True
         bd = "DCPR"
         usu = "root" 'en un uso normal es mejro que no sea as
         ' Server and password come from user settings. The user and database name are fixed.
@@ -554,14 +553,13 @@ ubupdate:
             gestion_de_error(ex.ToString)
             Select Case idioma
                 Case 0
-                    ListBox1.Items.Add("No se creo la base de datos." & vbNewLine & ex.Message.ToString)
+                    ListBox1.Items.Add("No se creo la base de datos." & vbNewLine & ex.Message)
 
                 Case 1
-                    ListBox1.Items.Add("Database Not Builded" & vbNewLine & ex.Message.ToString)
+                    ListBox1.Items.Add("Database Not Builded" & vbNewLine & ex.Message)
             End Select
             CrearBD.ShowDialog()
 
-            final = False
 
         End Try
 
@@ -574,18 +572,18 @@ ubupdate:
         ' Any failure while loading fingerprints is skipped, and startup goes on to ActInfoDB.
         On Error Resume Next
 
-        Dim r As String
+        Dim ruta As String
 
-        r = ""
+        ruta = ""
         ' Pedimos seleccionar BD
-        r = My.Settings.ruta_bd_h & "\" & "VELTEVIKRhubc.fdb"
+        ruta = My.Settings.ruta_bd_h & "\" & "VELTEVIKRhubc.fdb"
 
-        ToolStripStatusLabel1.Text = r
+        ToolStripStatusLabel1.Text = ruta
 
-        If r <> "" Then ' Si hay algo hacemos
+        If ruta <> "" Then ' Si hay algo hacemos
 
             ' A return of 0 is taken as a successful load; any other return is an error.
-            If NSDK_LoadDB(r) = 0 Then
+            If NSDK_LoadDB(ruta) = 0 Then
                 ListBox1.Items.Add("Se cargo la base de Datos de Huellas Correctamente !")
                 ToolStripStatusLabel1.Text = "Cargado Correctamente"
             Else
@@ -606,13 +604,12 @@ ubupdate:
     ' IDENTIFICACION
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         textcompro.Text = ""
-        Dim Codigo As String
         Dim uFIR As String
 
         ' The captured fingerprint is passed to UserIdentify, which fills the id and name boxes.
         uFIR = NSDK_GetHuella()
 
-        Codigo = UserIdentify(uFIR)
+        UserIdentify(uFIR)
 
 
     End Sub
@@ -622,7 +619,6 @@ ubupdate:
         Dim sUserID As String = NSDK_IdentifyUser(sUserFIR, 5)
         ' An empty result means no match, so the boxes show "----" and "Desconocido".
         If sUserID <> "" Then
-            sUserID = sUserID
             If DBCon Is Nothing = False Then DBCon.Close()
             DBCon.Open()
             ' Only the last four characters are kept as the user id. For example, "000123" becomes

@@ -18,7 +18,7 @@ Partial Public Class Form1
         End If
 
         DBCon.Open()
-        Dim K As Object, voy As IDataReader, cmd As MySqlCommand
+        Dim K As Object, reader As IDataReader, cmd As MySqlCommand
         cmd = New MySqlCommand
         cmd.Connection = DBCon
         cmd.CommandText = "SELECT * FROM usuarios where id = @id;"
@@ -26,7 +26,7 @@ Partial Public Class Form1
         cmd.CommandType = CommandType.Text
 
         Try
-            voy = cmd.ExecuteReader
+            reader = cmd.ExecuteReader
         Catch
             MsgBox("Error")
             Exit Sub
@@ -34,41 +34,41 @@ Partial Public Class Form1
 
         ' Only the last row's DF value is kept; "f" shows Fuera, "d" shows Dentro, anything else
         ' leaves the label unchanged.
-        While voy.Read = True
-            K = voy("DF")
+        While reader.Read = True
+            K = reader("DF")
             If K = "f" Then
                 fich_man.estadoact.Text = "Fuera"
             ElseIf K = "d" Then
                 fich_man.estadoact.Text = "Dentro"
             End If
         End While
-        voy.Close()
-        voy = Nothing
+        reader.Close()
+        reader = Nothing
         DBCon.Close()
     End Sub
-    Sub recuperar_configuracion(ByVal zt As Integer)
-        Dim voy As IDataReader
+    Sub recuperar_configuracion(ByVal idconfig As Integer)
+        Dim reader As IDataReader
         If Not DBCon Is Nothing Then
             DBCon.Close()
         End If
         DBCon.Open()
         Dim cmd As New MySqlCommand
         cmd.Connection = DBCon
-        ' zt is an Integer, so the concatenation can only add a number to the query.
-        cmd.CommandText = "SELECT valor FROM configuracion where id = " & zt
+        ' idconfig is an Integer, so the concatenation can only add a number to the query.
+        cmd.CommandText = "SELECT valor FROM configuracion where id = " & idconfig
         cmd.CommandType = CommandType.Text
         Try
-            voy = cmd.ExecuteReader
+            reader = cmd.ExecuteReader
         Catch
             MsgBox("Error " & Err.Description)
             Exit Sub
         End Try
         ' The last matching row wins; with no row tvalor keeps whatever it held before.
-        While voy.Read = True
-            tvalor = voy("valor")
+        While reader.Read = True
+            tvalor = reader("valor")
         End While
-        voy.Close()
-        voy = Nothing
+        reader.Close()
+        reader = Nothing
 
         ' An empty value is stored as "0" so later numeric use of tvalor has a number.
         If tvalor = "" Then
@@ -78,15 +78,15 @@ Partial Public Class Form1
     End Sub
     Public Sub cmdSaveDB_Click()
         ToolStripStatusLabel1.Text = "Guardando Huellas"
-        Dim aja As String = ""
+        Dim ruta As String = ""
 
         '//Start SaveDB
-        aja = My.Settings.ruta_bd_h & "\" & "VELTEVIKRhubc.fdb"
-        ToolStripStatusLabel1.Text = aja
+        ruta = My.Settings.ruta_bd_h & "\" & "VELTEVIKRhubc.fdb"
+        ToolStripStatusLabel1.Text = ruta
 
-        If Not aja = "" Then
+        If Not ruta = "" Then
             ' A result of 0 counts as saved; any other result is an error.
-            If NSDK.NSDK_SaveDB(aja) = 0 Then
+            If NSDK.NSDK_SaveDB(ruta) = 0 Then
                 ListBox1.Items.Add("La base de datos de huellas se grabo correctamente !")
                 ToolStripStatusLabel1.Text = "Guardado Correctamente"
             Else
@@ -107,20 +107,18 @@ Partial Public Class Form1
     ''' </summary>
     Sub creartablatempfichajestotales()
         Dim drt As IDataReader
-        Dim na As Integer = 0
         Dim aux1 As String
         Dim auxf1 As Date
         Dim auxf2 As Date
-        Dim rty As String
-        Dim fechaa As String = Format(Now.Date, "yyyy/MM/dd")
-        Dim MysqlConn4 As MySqlCommand
+        Dim nombre As String
+        Dim cmdtabla As MySqlCommand
         Dim sql4 As String
-        Dim tablaxx As String
+        Dim tablatemp As String
         Dim minutov3 As String
         Dim segundov3 As String
         Dim horasTrabajadas As Date
-        Dim prim As String
-        Dim ulti As String
+        Dim totalv3 As String
+        Dim horav3 As String
 
         Dim er1 As Exception
         Dim auxff1 As Date
@@ -134,76 +132,76 @@ Partial Public Class Form1
         End If
         DBCon.Open()
 
-        tablaxx = "temporal_total"
+        tablatemp = "temporal_total"
 
         '//drop created table
         Try
             ' The drop fails when the table does not exist yet, as on a first run; that error is
             ' ignored so the table is still created below.
-            Dim MysqlConn10 As MySqlCommand
-            MysqlConn10 = New MySqlCommand
-            Dim sql10 As String = "drop table " & tablaxx
-            MysqlConn10.CommandText = sql10
-            MysqlConn10.CommandType = CommandType.Text
-            MysqlConn10.Connection = DBCon
-            MysqlConn10.ExecuteNonQuery()
+            Dim cmdborrar As MySqlCommand
+            cmdborrar = New MySqlCommand
+            Dim sql10 As String = "drop table " & tablatemp
+            cmdborrar.CommandText = sql10
+            cmdborrar.CommandType = CommandType.Text
+            cmdborrar.Connection = DBCon
+            cmdborrar.ExecuteNonQuery()
         Catch
 
         End Try
 
         ' All columns are varchar, so Horas_Trabajadas holds text such as "26:30:00" and can
         ' exceed 24 hours.
-        sql4 = "CREATE TABLE `DCPR`.`" & tablaxx & "` (" & _
+        sql4 = "CREATE TABLE `DCPR`.`" & tablatemp & "` (" & _
                     "  `id` int(11) NOT NULL AUTO_INCREMENT," & _
                     "  PRIMARY KEY (`id`)" & _
                     ") ENGINE=InnoDB;"
 
-        MysqlConn4 = New MySqlCommand
-        MysqlConn4.CommandText = sql4
-        MysqlConn4.CommandType = CommandType.Text
-        MysqlConn4.Connection = DBCon
-        MysqlConn4.ExecuteNonQuery()
+        cmdtabla = New MySqlCommand
+        cmdtabla.CommandText = sql4
+        cmdtabla.CommandType = CommandType.Text
+        cmdtabla.Connection = DBCon
+        cmdtabla.ExecuteNonQuery()
 
 
-        sql4 = "ALTER TABLE `DCPR`.`" & tablaxx & "` ADD COLUMN `codusuario` varchar(40) NULL DEFAULT NULL;"
+        sql4 = "ALTER TABLE `DCPR`.`" & tablatemp & "` ADD COLUMN `codusuario` varchar(40) NULL DEFAULT NULL;"
 
-        MysqlConn4 = New MySqlCommand
-        MysqlConn4.CommandText = sql4
-        MysqlConn4.CommandType = CommandType.Text
-        MysqlConn4.Connection = DBCon
-        MysqlConn4.ExecuteNonQuery()
+        cmdtabla = New MySqlCommand
+        cmdtabla.CommandText = sql4
+        cmdtabla.CommandType = CommandType.Text
+        cmdtabla.Connection = DBCon
+        cmdtabla.ExecuteNonQuery()
 
-        sql4 = "ALTER TABLE `DCPR`.`" & tablaxx & "` ADD COLUMN `usuario` varchar(40) NULL DEFAULT NULL;"
+        sql4 = "ALTER TABLE `DCPR`.`" & tablatemp & "` ADD COLUMN `usuario` varchar(40) NULL DEFAULT NULL;"
 
-        MysqlConn4 = New MySqlCommand
-        MysqlConn4.CommandText = sql4
-        MysqlConn4.CommandType = CommandType.Text
-        MysqlConn4.Connection = DBCon
-        MysqlConn4.ExecuteNonQuery()
+        cmdtabla = New MySqlCommand
+        cmdtabla.CommandText = sql4
+        cmdtabla.CommandType = CommandType.Text
+        cmdtabla.Connection = DBCon
+        cmdtabla.ExecuteNonQuery()
 
-        sql4 = "ALTER TABLE `DCPR`.`" & tablaxx & "` ADD COLUMN `fecha_inicio` varchar(40) NULL DEFAULT NULL;"
+        sql4 = "ALTER TABLE `DCPR`.`" & tablatemp & "` ADD COLUMN `fecha_inicio` varchar(40) NULL DEFAULT NULL;"
 
-        MysqlConn4 = New MySqlCommand
-        MysqlConn4.CommandText = sql4
-        MysqlConn4.CommandType = CommandType.Text
-        MysqlConn4.Connection = DBCon
-        MysqlConn4.ExecuteNonQuery()
+        cmdtabla = New MySqlCommand
+        cmdtabla.CommandText = sql4
+        cmdtabla.CommandType = CommandType.Text
+        cmdtabla.Connection = DBCon
+        cmdtabla.ExecuteNonQuery()
 
-        sql4 = "ALTER TABLE `DCPR`.`" & tablaxx & "` ADD COLUMN `fecha_fin` varchar(40) NULL DEFAULT NULL;"
+        sql4 = "ALTER TABLE `DCPR`.`" & tablatemp & "` ADD COLUMN `fecha_fin` varchar(40) NULL DEFAULT NULL;"
 
-        MysqlConn4 = New MySqlCommand
-        MysqlConn4.CommandText = sql4
-        MysqlConn4.CommandType = CommandType.Text
-        MysqlConn4.Connection = DBCon
-        MysqlConn4.ExecuteNonQuery()
+        cmdtabla = New MySqlCommand
+        cmdtabla.CommandText = sql4
+        cmdtabla.CommandType = CommandType.Text
+        cmdtabla.Connection = DBCon
+        cmdtabla.ExecuteNonQuery()
 
-        sql4 = "ALTER TABLE `DCPR`.`" & tablaxx & "` ADD COLUMN `Horas_Trabajadas` varchar(40) NULL DEFAULT NULL;"
+        sql4 = "ALTER TABLE `DCPR`.`" & tablatemp & "` ADD COLUMN `Horas_Trabajadas` varchar(40) NULL DEFAULT NULL;"
 
-        MysqlConn4 = New MySqlCommand
-        MysqlConn4.CommandText = sql4
-        MysqlConn4.CommandType = CommandType.Text
-        MysqlConn4.Connection = DBCon
-        MysqlConn4.ExecuteNonQuery()
+        cmdtabla = New MySqlCommand
+        cmdtabla.CommandText = sql4
+        cmdtabla.CommandType = CommandType.Text
+        cmdtabla.Connection = DBCon
+        cmdtabla.ExecuteNonQuery()
         DBCon.Close()
 
         '////////////////////////////// AGREGO ELEMENTOS AL GRID
@@ -214,14 +212,14 @@ Partial Public Class Form1
         ' Connector/NET connection allows only one open reader at a time.
         DBCon3.Open()
 
-        Dim msMysqlConn As MySqlCommand
-        msMysqlConn = New MySqlCommand
-        msMysqlConn.Connection = DBCon3
-        msMysqlConn.CommandText = "SELECT * FROM usuarios"
-        msMysqlConn.CommandType = CommandType.Text
+        Dim cmdusuarios As MySqlCommand
+        cmdusuarios = New MySqlCommand
+        cmdusuarios.Connection = DBCon3
+        cmdusuarios.CommandText = "SELECT * FROM usuarios"
+        cmdusuarios.CommandType = CommandType.Text
 
         Try
-            drt = msMysqlConn.ExecuteReader
+            drt = cmdusuarios.ExecuteReader
 
         Catch
             ListBox1.Items.Add("Error")
@@ -235,14 +233,12 @@ Partial Public Class Form1
             auxf1 = CDate("00:00:00")
             horasTrabajadas = CDate("00:00:00")
             auxf2 = CDate("00:00:00")
-            auxf2 = CDate("00:00:00")
-            na = na + 1
 
             aux1 = drt("id")
-            rty = drt("nombre")
+            nombre = drt("nombre")
 
-            Dim MysqlConn2 As MySqlCommand
-            Dim msMysqlConn2 As IDataReader
+            Dim cmdfichajes As MySqlCommand
+            Dim drfichajes As IDataReader
 
             If Not DBCon Is Nothing Then
                 DBCon.Close()
@@ -250,28 +246,28 @@ Partial Public Class Form1
 
             DBCon.Open()
 
-            MysqlConn2 = New MySqlCommand
-            MysqlConn2.Connection = DBCon
+            cmdfichajes = New MySqlCommand
+            cmdfichajes.Connection = DBCon
             ' BETWEEN includes both end dates; the dates are bound as the raw text of the two
             ' fields. Rows come in time order, so each exit pairs with the entry before it.
-            MysqlConn2.CommandText = "SELECT * FROM fichajes where (codusuario = @codusuario) and (fecha between @fecha1 And @fecha2) order by fecha, time(hora)"
-            MysqlConn2.Parameters.AddWithValue("@codusuario", aux1)
-            MysqlConn2.Parameters.AddWithValue("@fecha1", My.Forms.fichtotal.fechalistadosemp1.Text)
-            MysqlConn2.Parameters.AddWithValue("@fecha2", My.Forms.fichtotal.fechalistadosemp2.Text)
-            MysqlConn2.CommandType = CommandType.Text
+            cmdfichajes.CommandText = "SELECT * FROM fichajes where (codusuario = @codusuario) and (fecha between @fecha1 And @fecha2) order by fecha, time(hora)"
+            cmdfichajes.Parameters.AddWithValue("@codusuario", aux1)
+            cmdfichajes.Parameters.AddWithValue("@fecha1", My.Forms.fichtotal.fechalistadosemp1.Text)
+            cmdfichajes.Parameters.AddWithValue("@fecha2", My.Forms.fichtotal.fechalistadosemp2.Text)
+            cmdfichajes.CommandType = CommandType.Text
 
             Try
-                msMysqlConn2 = MysqlConn2.ExecuteReader
+                drfichajes = cmdfichajes.ExecuteReader
             Catch
                 ListBox1.Items.Add("Error")
                 Exit Sub
             End Try
 
-            While msMysqlConn2.Read
+            While drfichajes.Read
 
                 '//En varaible ES recoge el estado
                 Dim ES As String
-                ES = msMysqlConn2("ES")
+                ES = drfichajes("ES")
 
 
                 ' Rows are paired in time order: an entry sets the start, and any other ES value
@@ -280,7 +276,7 @@ Partial Public Class Form1
 
                     'hallar mayor y menor hora
                     Try
-                        auxf1 = msMysqlConn2("hora")
+                        auxf1 = drfichajes("hora")
                     Catch er1
                         gestion_de_error(er1.ToString)
                         MsgBox("Error " & er1.ToString)
@@ -289,7 +285,7 @@ Partial Public Class Form1
                 Else
 
                     Try
-                        auxf2 = msMysqlConn2("hora")
+                        auxf2 = drfichajes("hora")
                     Catch er2
                         gestion_de_error(er2.ToString)
                         MsgBox("Error " & er2.ToString)
@@ -342,26 +338,26 @@ Partial Public Class Form1
                 End If
 
             End While
-            msMysqlConn2.Close()
-            msMysqlConn2 = Nothing
+            drfichajes.Close()
+            drfichajes = Nothing
 
             DBCon.Close()
 
-            prim = "0"
-            ulti = "0"
+            totalv3 = "0"
+            horav3 = "0"
             minutov3 = "0"
             segundov3 = "0"
 
 
             ' Total hours are 24 * (whole days since the starting day) + Hour; 26h30m lands one day
             ' on, Hour 2, giving 24 + 2 = 26 and "26:30:00", and a month or more keeps its days.
-            ulti = 24 * (horasTrabajadas - Date.MinValue).Days
+            horav3 = 24 * (horasTrabajadas - Date.MinValue).Days
 
-            ulti = Int(ulti) + horasTrabajadas.Hour
+            horav3 = Int(horav3) + horasTrabajadas.Hour
 
             ' Each part is padded to two digits, so 5 minutes becomes "05".
-            If Len(ulti) = 1 Then
-                ulti = "0" & ulti
+            If Len(horav3) = 1 Then
+                horav3 = "0" & horav3
             End If
 
             minutov3 = horasTrabajadas.Minute
@@ -373,7 +369,7 @@ Partial Public Class Form1
             If Len(segundov3) = 1 Then
                 segundov3 = "0" & segundov3
             End If
-            prim = ulti & ":" & minutov3 & ":" & segundov3
+            totalv3 = horav3 & ":" & minutov3 & ":" & segundov3
 
 
             If Not DBCon Is Nothing Then
@@ -382,21 +378,21 @@ Partial Public Class Form1
 
             DBCon.Open()
 
-            Dim MysqlConn6 As MySqlCommand
+            Dim cmdinsertar As MySqlCommand
 
-            MysqlConn6 = New MySqlCommand
+            cmdinsertar = New MySqlCommand
             ' Values are bound as parameters; only the table name is concatenated, and it is a
             ' constant here.
-            Dim sql6 As String = "INSERT INTO " & tablaxx & " (codusuario,usuario,fecha_inicio,fecha_fin, horas_trabajadas) values(@codusuario, @usuario, @fecha_inicio, @fecha_fin, @horas_trabajadas)"
-            MysqlConn6.CommandText = sql6
-            MysqlConn6.Parameters.AddWithValue("@codusuario", aux1)
-            MysqlConn6.Parameters.AddWithValue("@usuario", rty)
-            MysqlConn6.Parameters.AddWithValue("@fecha_inicio", My.Forms.fichtotal.fechalistadosemp1.Text)
-            MysqlConn6.Parameters.AddWithValue("@fecha_fin", My.Forms.fichtotal.fechalistadosemp2.Text)
-            MysqlConn6.Parameters.AddWithValue("@horas_trabajadas", prim)
-            MysqlConn6.CommandType = CommandType.Text
-            MysqlConn6.Connection = DBCon
-            MysqlConn6.ExecuteNonQuery()
+            Dim sql6 As String = "INSERT INTO " & tablatemp & " (codusuario,usuario,fecha_inicio,fecha_fin, horas_trabajadas) values(@codusuario, @usuario, @fecha_inicio, @fecha_fin, @horas_trabajadas)"
+            cmdinsertar.CommandText = sql6
+            cmdinsertar.Parameters.AddWithValue("@codusuario", aux1)
+            cmdinsertar.Parameters.AddWithValue("@usuario", nombre)
+            cmdinsertar.Parameters.AddWithValue("@fecha_inicio", My.Forms.fichtotal.fechalistadosemp1.Text)
+            cmdinsertar.Parameters.AddWithValue("@fecha_fin", My.Forms.fichtotal.fechalistadosemp2.Text)
+            cmdinsertar.Parameters.AddWithValue("@horas_trabajadas", totalv3)
+            cmdinsertar.CommandType = CommandType.Text
+            cmdinsertar.Connection = DBCon
+            cmdinsertar.ExecuteNonQuery()
 
             DBCon.Close()
 
@@ -407,7 +403,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub showgridtotal()
-        Dim msMysqlConn As MySqlDataAdapter
+        Dim adaptador As MySqlDataAdapter
         Dim cmd As New MySqlCommand
         If Not DBCon Is Nothing Then
             DBCon.Close()
@@ -418,11 +414,11 @@ Partial Public Class Form1
 
         cmd.CommandType = CommandType.Text
         cmd.Connection = DBCon
-        msMysqlConn = New MySqlDataAdapter(cmd)
+        adaptador = New MySqlDataAdapter(cmd)
         Dim ds As New DataSet()
         Try
 
-            msMysqlConn.Fill(ds)
+            adaptador.Fill(ds)
 
             fichtotal.DataGrid4.DataSource = ds.Tables(0).DefaultView
         Catch
@@ -449,11 +445,11 @@ Partial Public Class Form1
         objDevice.Close(objDevice.OpenedDeviceID)
 
         objDevice.Open(4)
-        ' ErrorCode 0 is taken as a successful open; only then does the button handler run.
+        ' ErrorCode 0 is taken as a successful open; only then does the continuous reader run.
         If objDevice.ErrorCode = 0 Then
             ListBox1.Items.Add("Device Open Success !")
 
-            Button3_Click_1()
+            lector_continuo()
 
         Else
 
@@ -533,24 +529,24 @@ Partial Public Class Form1
         ' can differ between machines.
         fecha4 = Format(Now.Date, "yyyy/MM/dd") & " " & horax4
 
-        Dim MysqlConn2 As MySqlCommand
+        Dim comando As MySqlCommand
 
-        MysqlConn2 = New MySqlCommand
-        MysqlConn2.Connection = dbCon_ext
+        comando = New MySqlCommand
+        comando.Connection = dbCon_ext
 
         ' Every report is inserted with estado '0'.
         Dim sql As String = "INSERT INTO incidencias_licenciabdc946111b3 (id_licencia,id_usuario,descripcion_error,fecha,estado) values(@id_licencia, @id_usuario, @descripcion_error, @fecha, '0')"
-        MysqlConn2.CommandText = sql
-        MysqlConn2.Parameters.AddWithValue("@id_licencia", My.Settings.ID_licencia)
-        MysqlConn2.Parameters.AddWithValue("@id_usuario", If(id_usuario_licencia, ""))
-        MysqlConn2.Parameters.AddWithValue("@descripcion_error", If(desc_error, ""))
-        MysqlConn2.Parameters.AddWithValue("@fecha", fecha4)
-        MysqlConn2.CommandType = CommandType.Text
+        comando.CommandText = sql
+        comando.Parameters.AddWithValue("@id_licencia", My.Settings.ID_licencia)
+        comando.Parameters.AddWithValue("@id_usuario", If(id_usuario_licencia, ""))
+        comando.Parameters.AddWithValue("@descripcion_error", If(desc_error, ""))
+        comando.Parameters.AddWithValue("@fecha", fecha4)
+        comando.CommandType = CommandType.Text
 
         Try
             ' A closed connection from Conexion_externa makes this throw, which shows the red
             ' notice instead of the green one.
-            MysqlConn2.ExecuteNonQuery()
+            comando.ExecuteNonQuery()
 
             aviso.ForeColor = Color.Green
             aviso.Text = "Fue enviado un informe sobre el error a Velnenix, puede consultar su estado entrando en el 'Area Privada' de www.velnenix.com."
