@@ -29,22 +29,15 @@ Partial Public Class Form1
 
         End If
 
-        Dim temp As Date = Now
-        Dim fechatemp As String = Format(temp.Date, "yyyy/MM/dd")
-        Dim consulta As String
-        Dim re As DateTime
         Dim ntempfi As Date
         Dim ntempff As Date
         Dim ntempfe As Date
         Dim ntempfeANTI As Date
         Dim ntempfeRR As Date
         Dim ntempall As Date
-        Dim h3 As String
-        Dim ef As String
         Dim fe As Date
         Dim fs As Date
 
-        Dim nrow As Integer
 
         Dim usu As String
         Dim estadofich As String
@@ -52,12 +45,9 @@ Partial Public Class Form1
         Dim retraso As DateTime
         Dim anticipo As DateTime
         Dim codusu As String
-        Dim indice As Integer
-        Dim nombre As String
         Dim h As String
 
         Dim tablatemp As String = "temporal"
-        Dim tablat2 As String = "fichajes"
 
         Select Case idioma
             Case 0
@@ -76,8 +66,8 @@ Partial Public Class Form1
             Dim command2 As MySqlCommand
 
 
-            ' The drop runs inside an empty Try so that a missing table on the first run does not
-            ' stop the rebuild below.
+            ' The drop runs inside a Try with an empty Catch, so that a missing table on the first
+            ' run does not stop the rebuild below.
             command2 = New MySqlCommand
             command2.CommandText = "drop table " & tablatemp
             command2.CommandType = CommandType.Text
@@ -153,12 +143,11 @@ Partial Public Class Form1
 
         With fichemp
             Dim command3 As MySqlCommand
-            Dim da3 As MySqlDataAdapter
-            Dim da2 As IDataReader
+            Dim dr As IDataReader
 
             command3 = New MySqlCommand
-            Dim nat As String
-            Dim vara As Integer
+            Dim caracter As String
+            Dim largo As Integer
             Dim f As Integer
 
             Dim rest As Integer
@@ -167,10 +156,10 @@ Partial Public Class Form1
             ' The user code is the text before the first space in the selected item, so "17 X"
             ' gives "17". If the item has no space, codusu stays Nothing and the query matches an
             ' empty code.
-            vara = Len(.usuariosempa.SelectedItem.ToString)
-            For f = 1 To vara
-                nat = Mid(.usuariosempa.SelectedItem.ToString, f, 1)
-                If nat = " " Then
+            largo = Len(.usuariosempa.SelectedItem.ToString)
+            For f = 1 To largo
+                caracter = Mid(.usuariosempa.SelectedItem.ToString, f, 1)
+                If caracter = " " Then
                     rest = f - 1
                     codusu = Mid(.usuariosempa.SelectedItem.ToString, 1, rest)
                     Exit For
@@ -195,7 +184,7 @@ Partial Public Class Form1
             command3.CommandType = CommandType.Text
 
             Try
-                da2 = command3.ExecuteReader
+                dr = command3.ExecuteReader
             Catch
                 ' On a query failure the error goes to ListBox1 and the method leaves. "temporal"
                 ' stays empty, the totals labels keep their old text and the status label still
@@ -204,20 +193,20 @@ Partial Public Class Form1
                 Exit Sub
             End Try
 
-            Do While da2.Read
+            Do While dr.Read
 
-                usu = da2("usuaRIO")
-                estadofich = da2("ES")
-                fecha = da2("fecha")
+                usu = dr("usuaRIO")
+                estadofich = dr("ES")
+                fecha = dr("fecha")
                 ' If the column cannot be read into a DateTime (for example a NULL value), the
                 ' Catch sets midnight, so this row adds nothing.
                 Try
-                    retraso = da2("retraso")
+                    retraso = dr("retraso")
                 Catch
                     retraso = Nothing
                 End Try
                 Try
-                    anticipo = da2("anticipo")
+                    anticipo = dr("anticipo")
                 Catch
                     anticipo = Nothing
                 End Try
@@ -226,7 +215,7 @@ Partial Public Class Form1
                 ' recent entry time in fe. An exit with no entry before it pairs with the default
                 ' Date (midnight).
                 If estadofich = "Entrada" Then
-                    fe = da2("hora")
+                    fe = dr("hora")
                     Try
                         ' The totals are Date values that start at midnight on day 1 of year 1.
                         ' Each whole 24 hours moves Day forward by one, and the formatting below
@@ -248,10 +237,10 @@ Partial Public Class Form1
 
                 Else
 
-                    fs = da2("hora")
+                    fs = dr("hora")
                     Try
-                        ' If sTiempo(fe, fs) throws, the duration is taken as 24 hours minus
-                        ' sTiempo(fs, fe) instead.
+                        ' If the text of sTiempo(fe, fs) is no Date (an exit before its entry gives
+                        ' negative parts), the duration is taken as 24 hours minus sTiempo(fs, fe).
                         ntempall = sTiempo(fe, fs)
                     Catch
                         Try
@@ -297,7 +286,7 @@ Partial Public Class Form1
                         MsgBox("Error " & ex.ToString)
                     End Try
 
-                    ' Inserts go through DBCon2 because DBCon still holds the open reader da2, and
+                    ' Inserts go through DBCon2 because DBCon still holds the open reader dr, and
                     ' a MySql.Data connection cannot run a second command while a reader is open
                     ' on it.
                     If Not DBCon2 Is Nothing Then
@@ -319,7 +308,7 @@ Partial Public Class Form1
                     DBCon2.Close()
                 End If
             Loop
-            da2 = Nothing
+            dr = Nothing
             DBCon.Close()
 
             Dim h1 As String = "0"
@@ -483,8 +472,6 @@ Partial Public Class Form1
                 ListBox1.Items.Add("Error " & Err.Description)
                 Exit Sub
             End Try
-            Dim contador As Integer
-            contador = .DataGrid4.RowCount
 
             DBCon.Close()
 
@@ -518,8 +505,6 @@ Partial Public Class Form1
             .ListBox1.Items.Clear()
             .ListBox2.Items.Clear()
             Dim command As MySqlCommand
-            Dim da As MySqlDataAdapter
-            Dim ds As DataSet
             Dim dr As IDataReader
             command = New MySqlCommand
             command.Connection = DBCon
@@ -553,14 +538,13 @@ Partial Public Class Form1
             DBCon.Open()
 
             Dim command1 As MySqlCommand
-            Dim da1 As MySqlDataAdapter
-            Dim da2 As IDataReader
+            Dim dr2 As IDataReader
             command1 = New MySqlCommand
             command1.Connection = DBCon
             command1.CommandText = "SELECT * FROM  usuarios "
             command1.CommandType = CommandType.Text
             Try
-                da2 = command1.ExecuteReader
+                dr2 = command1.ExecuteReader
             Catch
                 ListBox1.Items.Add("Error " & Err.Description)
                 Exit Sub
@@ -593,8 +577,6 @@ Partial Public Class Form1
             End If
             DBCon.Open()
             Dim command As MySqlCommand
-            Dim da As MySqlDataAdapter
-            Dim ds As DataSet
             Dim dr As IDataReader
             command = New MySqlCommand
             command.Connection = DBCon

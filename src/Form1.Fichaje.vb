@@ -9,8 +9,8 @@ Partial Public Class Form1
 
 
     'Salida y entrada
-    Private Sub anotar_fichaje(ByVal x As Integer)
-        ' Records a punch for user id x. tipo picks the branch: "Comprobando" records nothing,
+    Private Sub anotar_fichaje(ByVal codusuario As Integer)
+        ' Records a punch for user id codusuario. tipo picks the branch: "Comprobando" records nothing,
         ' "Incidencia" logs a start or end of incidence inci, and any other value records a
         ' clock-in or clock-out. The "/" in this format is the current culture's date separator,
         ' so the stored text follows the machine's settings.
@@ -64,7 +64,7 @@ Partial Public Class Form1
             Dim cmd5 As New MySqlCommand
             Dim DBReader3 As IDataReader
             cmd5.Connection = DBCon
-            cmd5.CommandText = "SELECT * FROM incidencias where (codusuario = '" & x & "') and (incidencia = '" & inci & "') order by id;"
+            cmd5.CommandText = "SELECT * FROM incidencias where (codusuario = '" & codusuario & "') and (incidencia = '" & inci & "') order by id;"
             cmd5.CommandType = CommandType.Text
 
             Try
@@ -104,7 +104,7 @@ Partial Public Class Form1
                 DBCon.Open()
 
                 Dim cmd6 As New MySqlCommand
-                cmd6.CommandText = "INSERT INTO incidencias(codusuario,usuario, fecha,hora_inicio,incidencia,nombre_incidencia) values('" & x & "',@usuario,'" & fecha & "','" & horaactual & "','" & inci & "',@nombre)"
+                cmd6.CommandText = "INSERT INTO incidencias(codusuario,usuario, fecha,hora_inicio,incidencia,nombre_incidencia) values('" & codusuario & "',@usuario,'" & fecha & "','" & horaactual & "','" & inci & "',@nombre)"
                 cmd6.Parameters.AddWithValue("@usuario", textcompro2.Text)
                 ' If tipos_incidencia has no row for inci, descripcion stays Nothing and an empty
                 ' name is stored.
@@ -163,7 +163,7 @@ Partial Public Class Form1
                     DBCon.Open()
 
                     Dim cmd8 As New MySqlCommand
-                    cmd8.CommandText = "INSERT INTO incidencias(codusuario,usuario, fecha,hora_inicio,incidencia,nombre_incidencia) values('" & x & "',@usuario,'" & fecha & "','" & horaactual & "','" & inci & "',@nombre)"
+                    cmd8.CommandText = "INSERT INTO incidencias(codusuario,usuario, fecha,hora_inicio,incidencia,nombre_incidencia) values('" & codusuario & "',@usuario,'" & fecha & "','" & horaactual & "','" & inci & "',@nombre)"
                     cmd8.Parameters.AddWithValue("@usuario", textcompro2.Text)
                     cmd8.Parameters.AddWithValue("@nombre", If(descripcion, ""))
                     cmd8.CommandType = CommandType.Text
@@ -191,7 +191,7 @@ Partial Public Class Form1
             Dim DBReader As IDataReader
             cmd = New MySqlCommand
             cmd.Connection = DBCon
-            cmd.CommandText = "SELECT * FROM usuarios where id = " & x & ";"
+            cmd.CommandText = "SELECT * FROM usuarios where id = " & codusuario & ";"
             cmd.CommandType = CommandType.Text
 
             Try
@@ -218,7 +218,7 @@ Partial Public Class Form1
                 If DF = "d" Then
                     ES = "Salida"
                     Dim cmd3 As New MySqlCommand
-                    cmd3.CommandText = "update usuarios set DF= 'f' Where ID = '" & x & "'"
+                    cmd3.CommandText = "update usuarios set DF= 'f' Where ID = '" & codusuario & "'"
                     cmd3.CommandType = CommandType.Text
                     cmd3.Connection = DBCon2
                     cmd3.ExecuteNonQuery()
@@ -227,7 +227,7 @@ Partial Public Class Form1
                 ElseIf DF = "f" Then
                     ES = "Entrada"
                     Dim cmd3 As New MySqlCommand
-                    cmd3.CommandText = "update usuarios set DF= 'd' Where ID = '" & x & "'"
+                    cmd3.CommandText = "update usuarios set DF= 'd' Where ID = '" & codusuario & "'"
                     cmd3.CommandType = CommandType.Text
                     cmd3.Connection = DBCon2
                     cmd3.ExecuteNonQuery()
@@ -413,7 +413,7 @@ Partial Public Class Form1
             DBCon.Open()
 
             Dim cmd2 As New MySqlCommand
-            cmd2.CommandText = "INSERT INTO fichajes(codusuario,usuario, fecha,hora,retraso,anticipo,ES) values('" & x & "',@usuario,'" & fecha & "','" & horaactual & "','" & retraso & "','" & anticipo & "','" & ES & "')"
+            cmd2.CommandText = "INSERT INTO fichajes(codusuario,usuario, fecha,hora,retraso,anticipo,ES) values('" & codusuario & "',@usuario,'" & fecha & "','" & horaactual & "','" & retraso & "','" & anticipo & "','" & ES & "')"
             cmd2.Parameters.AddWithValue("@usuario", textcompro2.Text)
             cmd2.CommandType = CommandType.Text
             cmd2.Connection = DBCon
@@ -439,9 +439,7 @@ Partial Public Class Form1
         ' "Fichaje" matches neither special value in anotar_fichaje, so that method records a
         ' clock punch rather than an incidence.
         tipo = "Fichaje"
-        Dim identificado As String
-        Dim template2 As String = NSDK.NSDK_GetHuella()
-        identificado = UserIdentify(template2)
+        UserIdentify(NSDK.NSDK_GetHuella())
     End Sub
 
     Private Sub ToolStripStatusLabel1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripStatusLabel1.Click

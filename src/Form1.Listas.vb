@@ -8,8 +8,6 @@ Imports System.Media
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "whaddaya_want?"
-
     Private Sub llenarincidencias()
         'INCLUIMOS LAS INCIDENCIAS
         listinci.linci.Items.Clear()
@@ -169,7 +167,6 @@ Partial Public Class Form1
             Dim nl As Integer
             Dim nletra As Integer
             Dim letra As String
-            Dim seq As String
             Dim codigo As String
 
             ' Scans for the first space to isolate the id, for example "12 - Ana" gives codigo
@@ -224,8 +221,6 @@ Partial Public Class Form1
 
 
     End Sub
-
-#End Region
 
     Private Sub ListadoDeUsuariosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListadoDeUsuariosToolStripMenuItem.Click
 
@@ -287,7 +282,7 @@ Partial Public Class Form1
         DBCon.Open()
         Dim myreader As IDataReader
         Dim cmd As New MySqlCommand
-        Dim d As Integer
+        Dim activo As Integer
 
         With listusu
             cmd.Connection = DBCon
@@ -331,9 +326,9 @@ Partial Public Class Form1
                 .horario.SelectedIndex = myreader("HORARIO")
                 .departamento.SelectedIndex = myreader("DEPARTAMENTO")
                 .seccion.SelectedIndex = myreader("seccion")
-                d = myreader("activo")
+                activo = myreader("activo")
                 ' Only 1 means active, which matches the 1/0 written by guardarlistusuarios.
-                If d = 1 Then
+                If activo = 1 Then
                     .Activo.Checked = True
                 Else
                     .Activo.Checked = False
