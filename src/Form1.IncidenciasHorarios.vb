@@ -39,7 +39,6 @@ Partial Public Class Form1
                 command.CommandType = CommandType.Text
                 command.Connection = DBCon
                 command.ExecuteNonQuery()
-                Dim command2 As MySqlCommand
                 DBCon.Close()
             Catch
             End Try
@@ -50,46 +49,27 @@ Partial Public Class Form1
             DBCon.Open()
 
             Dim strsql As String
-            Dim strSQL3 As String
             Dim strSQL4 As String
 
             Dim command3 As MySqlCommand
-            Dim fechas As String
             Dim tipoincidencia As String
             Dim fincidencia As Date
-            Dim idus As Integer
             Dim cod As String
-            Dim uar As Integer
             Dim i As Integer
             Dim miuser As String
             Dim iusu As Integer
-            Dim nomuser As String
 
             Dim finalincidencia As Date
             Dim hini As Date
             Dim hfin As Date
             Dim thoras As Date
 
-            Dim cons_horarios As IDataReader
             Dim cons_insertinc As IDataReader
-
-            Dim mihini As Date
-            Dim misalida As Date
-
-            Dim mess As Integer
-
-            Dim faux As Date
-            Dim haux As Date
-
-            Dim tincid As String
 
             Dim nombreinc As String
             Dim resta As Integer
 
             Dim TIEMPO_POSITIVO As Date
-
-            faux = Now
-            fechas = Format(faux.Date, "yyyy/mm/dd")
 
             ' The table is made fresh on every run, so it only ever holds the rows of this report.
             ' It starts with just the id key, and each column is added after it, all as
@@ -183,7 +163,6 @@ Partial Public Class Form1
                     Exit For
                 End If
             Next
-            tincid = ""
 
             If Not DBCon Is Nothing Then
                 DBCon.Close()
@@ -290,27 +269,27 @@ Partial Public Class Form1
 
     Private Sub showgrid6()
 
-        Dim miAdaptadorvisitas As MySqlDataAdapter
-        Dim cmdvisitas As MySqlCommand
-        Dim dvisitas As DataSet
+        Dim miAdaptadorincidencias As MySqlDataAdapter
+        Dim cmdincidencias As MySqlCommand
+        Dim dincidencias As DataSet
 
-        cmdvisitas = New MySqlCommand
+        cmdincidencias = New MySqlCommand
 
         If Not DBCon Is Nothing Then
             DBCon.Close()
         End If
 
         DBCon.Open()
-        cmdvisitas.Connection = DBCon
+        cmdincidencias.Connection = DBCon
         ' The table name here has to match tabla in creartablatinc.
-        cmdvisitas.CommandText = "SELECT * FROM temporalinc"
-        cmdvisitas.CommandType = System.Data.CommandType.Text
-        cmdvisitas.Connection = DBCon
-        miAdaptadorvisitas = New MySqlDataAdapter(cmdvisitas)
-        dvisitas = New DataSet
+        cmdincidencias.CommandText = "SELECT * FROM temporalinc"
+        cmdincidencias.CommandType = System.Data.CommandType.Text
+        cmdincidencias.Connection = DBCon
+        miAdaptadorincidencias = New MySqlDataAdapter(cmdincidencias)
+        dincidencias = New DataSet
         Try
-            miAdaptadorvisitas.Fill(dvisitas)
-            Listadoinci.DataGrid4.DataSource = dvisitas.Tables(0).DefaultView
+            miAdaptadorincidencias.Fill(dincidencias)
+            Listadoinci.DataGrid4.DataSource = dincidencias.Tables(0).DefaultView
         Catch
             ListBox1.Items.Add("Error " & Err.Description) 'Se añade el error si lo hubiese
             Exit Sub
@@ -328,58 +307,13 @@ Partial Public Class Form1
 
     Sub empleadosincidencia()
 
-        Dim cons_usuarios As IDataReader
         Dim cons_incidencias As IDataReader
-        Dim cons_horarios As IDataReader
-        Dim cmd_insertincid As MySqlCommand
+        Dim cons_tipos As IDataReader
 
         empleinci.ListBox1.Items.Clear()
 
-        Dim idu As String
-        Dim i As Integer, alto As String
-        Dim uar As Integer
-        Dim tipoincidencia As String
-        Dim titulo As String
         Dim horfin As String
-        Dim fechacadena As String
-        Dim array_extras(500) As String
-        Dim horainiarray As String
-        Dim finalincidencia As Date
-        Dim faux As Date
-        Dim fechaincidencia As String
-        Dim oras As String
-        Dim exrows As String
-        Dim msj As String
-        Dim fechas As String
-        Dim cmd_horarios As MySqlCommand
-        Dim faux2 As Date
-        Dim aux1 As Integer
-        Dim arrayhoras(14) As Integer
-        Dim x As Integer
-        Dim dhoras As Date
-        Dim aux_columna As Integer
-        Dim dhaux As Date
-        Dim aux2 As Integer
-        Dim regextras As Integer
-        Dim idextras As String
-        Dim regproductos As Integer
-        Dim idproductos As String
-        Dim contator As Integer
-        Dim idfinal As String
-        Dim costo As String
-        Dim titulo2 As String
-        Dim lienaux As String
-        Dim aux1cadena As String
-        Dim longarray As Integer
-        Dim nombre_incidencia As String
-
-        alto = "0,80"
-        Select Case idioma
-            Case 0
-                titulo = "Empleado,Incidencia"
-            Case 1
-                titulo = "User ,Incidence"
-        End Select
+        Dim cmd_tipos As MySqlCommand
 
         With empleinci.ListBox1
             If Not DBCon Is Nothing Then
@@ -393,7 +327,6 @@ Partial Public Class Form1
             command3.Connection = DBCon
 
             command3.CommandText = "SELECT * FROM incidencias"
-            Dim fechaex As Date
 
             command3.CommandType = CommandType.Text
             Try
@@ -431,28 +364,28 @@ Partial Public Class Form1
                     End If
                     DBCon2.Open()
 
-                    cmd_horarios = New MySqlCommand
+                    cmd_tipos = New MySqlCommand
 
-                    cmd_horarios.Connection = DBCon2
-                    cmd_horarios.CommandText = "SELECT * FROM tipos_incidencia where id = @id;"
-                    cmd_horarios.Parameters.AddWithValue("@id", cons_incidencias.Item("incidencia"))
-                    cmd_horarios.CommandType = CommandType.Text
+                    cmd_tipos.Connection = DBCon2
+                    cmd_tipos.CommandText = "SELECT * FROM tipos_incidencia where id = @id;"
+                    cmd_tipos.Parameters.AddWithValue("@id", cons_incidencias.Item("incidencia"))
+                    cmd_tipos.CommandType = CommandType.Text
                     Try
-                        cons_horarios = cmd_horarios.ExecuteReader
+                        cons_tipos = cmd_tipos.ExecuteReader
                     Catch
                         ListBox1.Items.Add("Error") 'Se añade el error si lo hubiese
                         Exit Sub
                     End Try
-                    While cons_horarios.Read
+                    While cons_tipos.Read
 
                         ' The user and the description are joined with a comma, then every comma
                         ' becomes a tab, so the list shows tab-separated columns. Any comma inside
                         ' either value also turns into a tab.
-                        .Items.Add(Replace(cons_incidencias.Item("usuaRIO") & "," & cons_horarios.Item("descripcion"), ",", ControlChars.Tab))
+                        .Items.Add(Replace(cons_incidencias.Item("usuaRIO") & "," & cons_tipos.Item("descripcion"), ",", ControlChars.Tab))
 
                     End While
-                    cons_horarios.Close()
-                    cons_horarios = Nothing
+                    cons_tipos.Close()
+                    cons_tipos = Nothing
                     DBCon2.Close()
                 End If
             End While
@@ -594,31 +527,30 @@ Partial Public Class Form1
         End Select
         listhorarios.snhorario.SelectedIndex = 0
 
-        Dim cons_users As IDataReader
-        Dim cmd_usercod As MySqlCommand
-        Dim cons_usercod As IDataReader
+        Dim cmd_horarios As MySqlCommand
+        Dim cons_horarios As IDataReader
 
         If Not DBCon Is Nothing Then
             DBCon.Close()
         End If
 
         DBCon.Open()
-        cmd_usercod = New MySqlCommand
-        cmd_usercod.Connection = DBCon
-        cmd_usercod.CommandText = "SELECT * FROM horarios"
-        cmd_usercod.CommandType = CommandType.Text
+        cmd_horarios = New MySqlCommand
+        cmd_horarios.Connection = DBCon
+        cmd_horarios.CommandText = "SELECT * FROM horarios"
+        cmd_horarios.CommandType = CommandType.Text
         Try
-            cons_usercod = cmd_usercod.ExecuteReader
+            cons_horarios = cmd_horarios.ExecuteReader
         Catch
             ListBox1.Items.Add("Error " + Err.Description) 'Se añade el error si lo hubiese
             Exit Sub
         End Try
 
-        While cons_usercod.Read
-            listhorarios.snhorario.Items.Add(cons_usercod.Item("id"))
+        While cons_horarios.Read
+            listhorarios.snhorario.Items.Add(cons_horarios.Item("id"))
         End While
-        cons_usercod.Close()
-        cons_usercod = Nothing
+        cons_horarios.Close()
+        cons_horarios = Nothing
         DBCon.Close()
 
     End Sub
