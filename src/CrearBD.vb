@@ -19,19 +19,15 @@ Public Class CrearBD
         If CheckBox1.Checked = True Then
         Else
 
-
-            'Now the Main routine :-
             PB.Visible = True
 
-            Dim Sqlconnection As String
+            Dim Cadena_de_Conexion As String
 
             Dim DBC As MySqlConnection
 
             Dim SqlCommand As MySqlCommand
 
             Dim Sql As String
-
-            Dim ok As Boolean = True
 
 
             ' The range 0 to 100 matches the fixed values set below: 10, 20, 30, 35 and 40. The
@@ -44,8 +40,8 @@ Public Class CrearBD
             ' No database is named, because DCPR does not exist yet and must be created on this
             ' connection. The user is always root, and the server and password go into the string
             ' exactly as typed.
-            Sqlconnection = "server=" & serv.Text & ";uid=root;password=" & pass.Text & ";database="
-            DBC = New MySqlConnection(Sqlconnection)
+            Cadena_de_Conexion = "server=" & serv.Text & ";uid=root;password=" & pass.Text & ";database="
+            DBC = New MySqlConnection(Cadena_de_Conexion)
 
             ' A failed Open logs the error through Form1 and shows it, but does not leave the sub.
             ' The next command then runs on the unopened connection, and its handler shows "Error
@@ -54,8 +50,7 @@ Public Class CrearBD
                 DBC.Open()
             Catch ex As MySqlException
                 Form1.gestion_de_error(ex.ToString())
-                MsgBox(ex.Message.ToString)
-                ok = False
+                MsgBox(ex.Message)
             End Try
 
             PB.Value = 10

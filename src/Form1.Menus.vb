@@ -26,11 +26,9 @@ Partial Public Class Form1
                 DBCon.Close()
             End If
             DBCon.Open()
-            Dim RecuperaSQL As String
-            ' Removes the whole dcpr schema with all its tables, not just its rows.
-            RecuperaSQL = "Drop database dcpr;"
             comando = New MySqlCommand()
-            comando.CommandText = RecuperaSQL
+            ' Removes the whole dcpr schema with all its tables, not just its rows.
+            comando.CommandText = "Drop database dcpr;"
             comando.CommandType = CommandType.Text
             comando.Connection = DBCon
             comando.ExecuteNonQuery()
@@ -320,10 +318,9 @@ Partial Public Class Form1
         ' Clears the previous result and marks this capture as a clock-in ("Fichaje") before
         ' the fingerprint is read and identified.
         tipo = "Fichaje"
-        Dim associeuse As String
         Dim huellatomada As String = NSDK.NSDK_GetHuella()
         ' The return value is not used here.
-        associeuse = UserIdentify(huellatomada)
+        UserIdentify(huellatomada)
     End Sub
 
     Private Sub Button2_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -347,9 +344,8 @@ Partial Public Class Form1
         textcompro.Text = ""
         ' Same flow as Button1: the menu item records a clock-in.
         tipo = "Fichaje"
-        Dim associeuse As String
         Dim huellatomada As String = NSDK.NSDK_GetHuella()
-        associeuse = UserIdentify(huellatomada)
+        UserIdentify(huellatomada)
     End Sub
 
     Private Sub MarcarIncidenciaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MarcarIncidenciaToolStripMenuItem.Click

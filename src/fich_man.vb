@@ -19,9 +19,7 @@ Public Class fich_man
                 caracter = ""
                 caracter = Mid(usuarioslistados.SelectedItem.ToString, k, 1)
                 If caracter = " " Then
-                    Dim g As Integer
-                    g = k - 1
-                    iduc = Mid(usuarioslistados.SelectedItem.ToString, 1, g)
+                    iduc = Mid(usuarioslistados.SelectedItem.ToString, 1, k - 1)
                     Exit For
                 End If
             Next
@@ -42,9 +40,7 @@ Public Class fich_man
                 caracter = ""
                 caracter = Mid(usuarioslistados.SelectedItem.ToString, k, 1)
                 If caracter = " " Then
-                    Dim g As Integer
-                    g = k - 1
-                    iduc = Mid(usuarioslistados.SelectedItem.ToString, 1, g)
+                    iduc = Mid(usuarioslistados.SelectedItem.ToString, 1, k - 1)
                     Exit For
                 End If
             Next
@@ -78,9 +74,7 @@ Public Class fich_man
                 caracter = ""
                 caracter = Mid(usuarioslistados.SelectedItem.ToString, k, 1)
                 If caracter = " " Then
-                    Dim g As Integer
-                    g = k - 1
-                    iduc = Mid(usuarioslistados.SelectedItem.ToString, 1, g)
+                    iduc = Mid(usuarioslistados.SelectedItem.ToString, 1, k - 1)
                     Exit For
                 End If
             Next
@@ -90,9 +84,7 @@ Public Class fich_man
                 b = ""
                 b = Mid(linci.SelectedItem.ToString, l, 1)
                 If b = " " Then
-                    Dim j As Integer
-                    j = l - 1
-                    idi = Mid(linci.SelectedItem.ToString, 1, j)
+                    idi = Mid(linci.SelectedItem.ToString, 1, l - 1)
                     Exit For
                 End If
             Next
@@ -334,9 +326,7 @@ Public Class fich_man
                 caracter = ""
                 caracter = Mid(usuarioslistados.SelectedItem.ToString, k, 1)
                 If caracter = " " Then
-                    Dim g As Integer
-                    g = k - 1
-                    iduc = Mid(usuarioslistados.SelectedItem.ToString, 1, g)
+                    iduc = Mid(usuarioslistados.SelectedItem.ToString, 1, k - 1)
                     Exit For
                 End If
             Next
@@ -354,7 +344,6 @@ Public Class fich_man
     Public Sub revision_Estado_df(idu)
 
         Dim es As String
-        Dim valor As Boolean = True
         'DETECTA ULTIMO ESTADO FICHAJE
         If Not Form1.DBCon Is Nothing Then
             Form1.DBCon.Close()
