@@ -313,7 +313,7 @@ Partial Public Class Form1
 
             Dim h1 As String = "0"
             Dim h2 As String = "0"
-            Dim h3sss As String = "0"
+            Dim h3 As String = "0"
             Dim h4 As String = "0"
             ' Whole days since the starting day become hours. For example, 30 hours is held as day
             ' 2 at 06:00, which gives 24 * 1 + 6 = 30. The days are counted from the starting day,
@@ -325,9 +325,9 @@ Partial Public Class Form1
             If Len(h2) = 1 Then
                 h2 = "0" & h2
             End If
-            h3sss = ntempfi.Minute
-            If Len(h3sss) = 1 Then
-                h3sss = "0" & h3sss
+            h3 = ntempfi.Minute
+            If Len(h3) = 1 Then
+                h3 = "0" & h3
 
             End If
             h4 = ntempfi.Second
@@ -336,20 +336,20 @@ Partial Public Class Form1
 
             End If
 
-            h1 = h2 & ":" & h3sss & ":" & h4
+            h1 = h2 & ":" & h3 & ":" & h4
 
             Dim e1 As String = "0"
             Dim e2 As String = "0"
-            Dim e3sss As String = "0"
+            Dim e3 As String = "0"
             Dim e4 As String = "0"
             e2 = 24 * (ntempfeRR - Date.MinValue).Days
             e2 = Int(e2) + ntempfeRR.Hour
             If Len(e2) = 1 Then
                 e2 = "0" & e2
             End If
-            e3sss = ntempfeRR.Minute
-            If Len(e3sss) = 1 Then
-                e3sss = "0" & e3sss
+            e3 = ntempfeRR.Minute
+            If Len(e3) = 1 Then
+                e3 = "0" & e3
 
             End If
             e4 = ntempfeRR.Second
@@ -358,21 +358,21 @@ Partial Public Class Form1
 
             End If
 
-            e1 = e2 & ":" & e3sss & ":" & e4
+            e1 = e2 & ":" & e3 & ":" & e4
 
 
             Dim k1 As String = "0"
             Dim k2 As String = "0"
-            Dim k3sss As String = "0"
+            Dim k3 As String = "0"
             Dim k4 As String = "0"
             k2 = 24 * (ntempfeANTI - Date.MinValue).Days
             k2 = Int(k2) + ntempfeANTI.Hour
             If Len(k2) = 1 Then
                 k2 = "0" & k2
             End If
-            k3sss = ntempfeANTI.Minute
-            If Len(k3sss) = 1 Then
-                k3sss = "0" & k3sss
+            k3 = ntempfeANTI.Minute
+            If Len(k3) = 1 Then
+                k3 = "0" & k3
 
             End If
             k4 = ntempfeANTI.Second
@@ -381,7 +381,7 @@ Partial Public Class Form1
 
             End If
 
-            k1 = k2 & ":" & k3sss & ":" & k4
+            k1 = k2 & ":" & k3 & ":" & k4
 
             ' Runs after the loop so the grid shows every pair inserted above.
             showgrid5()
