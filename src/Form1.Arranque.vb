@@ -338,8 +338,8 @@ ubupdate:
     End Sub
 
     ''' <summary>
-    ''' This writes valor into the valor column of the CONFIGURACION row whose ID is idconfig. Values go
-    ''' through parameters, not string joins.
+    ''' This writes valor into the valor column of the CONFIGURACION row whose ID is idconfig.
+    ''' Values go through parameters, not string joins.
     ''' </summary>
     Sub UPDATE_CONFIGURACION(ByVal valor As String, ByVal idconfig As Integer)
 

@@ -10,8 +10,8 @@ Partial Public Class Form1
 
     'Salida y entrada
     Private Sub anotar_fichaje(ByVal codusuario As Integer)
-        ' Records a punch for user id codusuario. tipo picks the branch: "Comprobando" records nothing,
-        ' "Incidencia" logs a start or end of incidence inci, and any other value records a
+        ' Records a punch for user id codusuario. tipo picks the branch: "Comprobando" records
+        ' nothing, "Incidencia" logs a start or end of incidence inci, and any other value records a
         ' clock-in or clock-out. The "/" in this format is the current culture's date separator,
         ' so the stored text follows the machine's settings.
         Dim fecha As String = Format(Now.Date, "yyyy/MM/dd")
